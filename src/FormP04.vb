@@ -627,7 +627,7 @@ Public Class FormP04
                 Case 2
                     ' Left(…, 2) takes only the first two characters of the era date, as Title_Dsp
                     ' does.
-                    TMPWK = Trim(L和暦_S.和暦名) & Left(L和暦_S.和暦日付, 2) & "年度" & Space(1) & Trim(L名称_S.自治会名)
+                    TMPWK = Trim(L和暦_S.和暦名) & VBStrings.Left(L和暦_S.和暦日付, 2) & "年度" & Space(1) & Trim(L名称_S.自治会名)
 
                     TMPWK += "の会計を報告します。"
 
@@ -1255,7 +1255,7 @@ Public Class FormP04
         With TName
             Select Case mode
                 Case 0
-                    .Text = Trim(L和暦_S.和暦名) & Left(L和暦_S.和暦日付, 2) & "年度" _
+                    .Text = Trim(L和暦_S.和暦名) & VBStrings.Left(L和暦_S.和暦日付, 2) & "年度" _
                             & Space(2) & Trim(L名称_S.自治会名) & Space(2) & "決算書"
 
                 Case 1

@@ -46,6 +46,7 @@ Module FormSrv
     Public OGATA_PHAN As Integer
     Public OGATA_OVER As Integer
     Public OGATA_DBG As Integer = 0
+    Public VALMEDEX_DBG As Boolean = False
     Public HELP_END As Integer
     Public GLicense As String
     Public G_PATH As String = GetAppPath()

@@ -236,9 +236,9 @@ Partial Public Class Formm02
 #Region "ＰＲＩＶＡＴE入出結合 =================================="
     Private Sub 入出_Set()
         With Me.meidat
-            .Columns(2).Items.Add("")
-            .Columns(2).Items.Add("収入")
-            .Columns(2).Items.Add("支出")
+            CType(.Columns(2), DataGridViewComboBoxColumn).Items.Add("")
+            CType(.Columns(2), DataGridViewComboBoxColumn).Items.Add("収入")
+            CType(.Columns(2), DataGridViewComboBoxColumn).Items.Add("支出")
         End With
     End Sub
 #End Region

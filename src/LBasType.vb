@@ -137,9 +137,11 @@ Module LBasType
     ''' </summary>
     Structure 年度_F
         Dim 年度 As Integer
-        Dim 開始年月日 As String
-        Dim 終了年月日 As String
+        Dim 開始年月日 As Date
+        Dim 終了年月日 As Date
         Dim NOW_FLG As Integer
+        Dim 更新担当者, SELECT_NO As Integer
+        Dim 最終更新日付, 初回データ登録日, ER_String, O_YMD As String
     End Structure
 
 #End Region
@@ -205,6 +207,7 @@ Module LBasType
         Dim 最終更新日付 As String
 
         Dim 初回データ登録日 As String
+        Dim 和暦日付, ER_String, O_YMD As String
     End Structure
 #End Region
 
@@ -339,6 +342,77 @@ Module LBasType
         Dim 登録番号 As Integer
         Dim 自治会名 As String
         Dim MHDB As String
+    End Structure
+
+#End Region
+
+#Region "マスタ・明細"
+
+    Public G年度_S As LBasType.年度_F
+
+    Structure 行数_F
+        Dim 登録番号, 行数, 更新担当者 As Integer
+        Dim 最終更新日付, 初回データ登録日, ER_String, O_YMD As String
+    End Structure
+
+    Structure 名称_F
+        Dim 登録番号, 更新担当者 As Integer
+        Dim 自治会名, 最終更新日付, 初回データ登録日, ER_String, O_YMD As String
+    End Structure
+
+    Structure DBBackUP_F
+        Dim 登録番号 As Integer
+        Dim 元フォルダ, MHDB, 先フォルダ, ER_String As String
+    End Structure
+
+    Structure 費目_F
+        Dim 年度, 入出, 款, 項, 予算額, 決算額, 出力, 前年繰越費目, 更新担当者 As Integer
+        Dim 款費目名, 項費目名, 最終更新日付, 初回データ登録日, ER_String, O_YMD As String
+        Dim Select_no, H_LEVEL As Integer
+        Dim 印刷登録番号, 行番号 As Integer
+        Dim 款名称, 項名称 As String
+        Dim 款予算額, 款決算額, 款予算増減, 款前年予算額, 款決算増減 As Integer
+        Dim 出力名, 説明, 自治会名 As String
+        Dim 繰越文字列A, 繰越文字列B, 繰越文字列C, 繰越文字列D, 繰越文字列E As String
+        Dim 費目収入金額, 費目支出金額, 費目前年繰越額, 費目翌年繰越額 As Integer
+    End Structure
+
+    Structure 繰越_F
+        Dim 年度, 前年繰越額, 収入額, 支出額, 翌年繰越額, 更新担当者, Select_no As Integer
+        Dim 最終更新日付, 初回データ登録日, ER_String, O_YMD As String
+    End Structure
+
+    Structure 明細_F
+        Dim 年度, 入出, 登録番号 As Integer
+        Dim 起票日, 確定日 As Date
+        Dim 款, 項 As Integer
+        Dim 摘要 As String
+        Dim 収入金額, 支出金額, 差引残額, 更新担当者 As Integer
+        Dim 最終更新日付, 初回データ登録日, ER_String As String
+        Dim SELECT_NO As Integer
+        Dim O_YMD, 入出名, 自治会名 As String
+        Dim 年, 月, 日 As String
+        Dim 款費目名, 項費目名 As String
+        Dim 出納金額, 繰越金額, 印刷登録番号 As Integer
+        Dim Exc_FLG, Sort_FLG, 頁NO, 行数 As Integer
+    End Structure
+
+    Structure 担当_F
+        Dim 年度, 担当NO As Integer
+        Dim カナ名, 担当者名, 郵便番号, 住所1, 住所2, 住所3, 自宅電話, 携帯電話 As String
+        Dim 更新担当者, SELECT_NO As Integer
+        Dim 最終更新日付, 初回データ登録日, ER_String, O_YMD As String
+    End Structure
+
+    Structure 年度日付_F
+        Dim 年度 As Integer
+        Dim 年月日 As Date
+        Dim 更新担当者, SELECT_NO As Integer
+        Dim 最終更新日付, 初回データ登録日, ER_String, O_YMD As String
+    End Structure
+
+    Structure 件数_F
+        Dim 件数 As Long
     End Structure
 
 #End Region
