@@ -995,4 +995,8 @@ Public Class Form003
 
     End Sub
 
+    Private Sub ManuButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManuButton.Click
+        HELP_Read(Me)
+    End Sub
+
 End Class

@@ -1029,4 +1029,8 @@ Public Class Formp02
         Event_chk = Stop_Chk()
     End Sub
 
+    Private Sub ManuButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManuButton.Click
+        HELP_Read(Me)
+    End Sub
+
 End Class

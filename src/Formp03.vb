@@ -1843,4 +1843,9 @@ Public Class Formp03
         End If
         Call List_VB(0)
     End Sub
+
+    Private Sub ManuButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManuButton.Click
+        HELP_Read(Me)
+    End Sub
+
 End Class
