@@ -1,4 +1,5 @@
 Imports System.Reflection
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 ''' <summary>
 ''' Test helpers: a fresh data folder for each test, and a timer that answers the program's own
 ''' modal message boxes and dialogs while a handler runs, recording each message's text.
@@ -12,13 +13,13 @@ Module Ui
     Private WithEvents Tick As New Timer With {.Interval = 30}
 
     ''' <summary>Points G_PATH at a new empty folder and creates both databases there, as Initform does.</summary>
-    Public Sub FreshData()
+    Public Sub FreshData(Optional Create As Boolean = True)
         G_PATH = IO.Path.Combine(IO.Path.GetTempPath(), "wjtest", Guid.NewGuid().ToString("N"))
         Messages.Clear()
         Answer = Function(m) DialogResult.Yes
         OnForm = Sub(f) f.Close()
         Tick.Start()
-        Assert.Equal(0, InitApplication())
+        If Create Then Assert.Equal(0, InitApplication())
     End Sub
 
     Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
