@@ -15,6 +15,7 @@ Module Ui
     ''' <summary>Points G_PATH at a new empty folder and creates both databases there, as Initform does.</summary>
     Public Sub FreshData(Optional Create As Boolean = True)
         G_PATH = IO.Path.Combine(IO.Path.GetTempPath(), "wjtest", Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(G_PATH)
         Messages.Clear()
         Answer = Function(m) DialogResult.Yes
         OnForm = Sub(f) f.Close()
