@@ -355,7 +355,7 @@ Public Class Form001
             TInGak.Focus()
             TNendo.Focus()
         Else
-            Me.Dispose()
+            Me.Close()
         End If
 
     End Sub

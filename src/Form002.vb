@@ -553,7 +553,7 @@ Public Class Form002
             Else
                 ' Any failure in File_Open closes the form, for example a missing fiscal year or a
                 ' missing carry-over record.
-                Me.Dispose()
+                Me.Close()
 
             End If
             Active_chk = 1

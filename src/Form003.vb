@@ -843,7 +843,7 @@ Public Class Form003
 
             TNendo.Focus()
         Else
-            Call Me.Dispose()
+            Call Me.Close()
         End If
 
     End Sub

@@ -977,7 +977,7 @@ Public Class FormP01
 
         ' Any failure in File_Open or File_POpen closes the form.
         If r <> 0 Then
-            Me.Dispose()
+            Me.Close()
         Else
             On Error Resume Next
             Me.PriButton.Focus()

@@ -1552,7 +1552,7 @@ Public Class FormP04
             On Error Resume Next
             PriButton.Focus()
         Else
-            Me.Dispose()
+            Me.Close()
         End If
 
 

@@ -1162,7 +1162,7 @@ Public Class Formm01
         Err_No = File_Open()
         Me.Cursor = Cursors.Default  ' カーソルを元に戻す
         If Err_No <> 0 Then
-            Call Me.Dispose()
+            Call Me.Close()
         Else
             Call LBasClear.費目_Clear(Wk_Data)
             Wk_Data.入出 = OGATA_INOUT

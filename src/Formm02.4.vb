@@ -914,7 +914,7 @@ Partial Public Class Formm02
             meidat.Select()
 
         Else
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
 

@@ -577,7 +577,7 @@ Public Class Formm10
             On Error Resume Next
             TNendo.Focus()
         Else
-            Me.Dispose()
+            Me.Close()
         End If
 
     End Sub

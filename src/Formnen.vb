@@ -571,7 +571,7 @@ Public Class Formnen
             On Error Resume Next
             Call TNendo.Focus()
         Else
-            Call Me.Dispose()
+            Call Me.Close()
         End If
 
     End Sub

@@ -853,7 +853,7 @@ Public Class Formp02
             On Error Resume Next
             Me.Ymd0.Focus()
         Else
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
 

@@ -1358,7 +1358,7 @@ Public Class Formp03
             On Error Resume Next
             Tcode.Focus()
         Else
-            Me.Dispose()
+            Me.Close()
         End If
     End Sub
     '*************************************************************************************************

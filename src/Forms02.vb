@@ -324,7 +324,7 @@ Public Class Forms02
                 OKButton.Focus()
                 TrName.Focus()
             Else
-                Me.Dispose()
+                Me.Close()
             End If
             Active_chk = 1
         End If
