@@ -1283,4 +1283,10 @@ Public Class FormP01
             End If
         End With
     End Sub
+    '-----------------------------------------------------------------------
+    '    [中止]
+    '-----------------------------------------------------------------------
+    Private Sub StopButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
+        Event_chk = Stop_Chk()
+    End Sub
 End Class

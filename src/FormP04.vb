@@ -1874,4 +1874,10 @@ Public Class FormP04
             End If
         End With
     End Sub
+    ''' <summary>
+    ''' 中止: Data_PSet checks Event_chk after each row and stops with -9999.
+    ''' </summary>
+    Private Sub StopButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
+        Event_chk = Stop_Chk()
+    End Sub
 End Class
