@@ -19,6 +19,10 @@ Public Class StartTests
             Assert.Equal("FormKey", Shown)
             Assert.Equal("試用時の最大登録件数 [明細] 30", F.LBKey.Text)
             Assert.True(F.KeyButton.Visible)
+            Assert.Equal("", F.TNendo.Text)
+            Ui.Handle(F, "menubutton3_Click")
+            Assert.Equal("データ保存", F.RMenuButton0.Text)
+            Assert.Equal("レポートランタイムツール", F.RMenuButton5.Text)
         End Using
         Assert.Equal(6, Rows("SELECT * FROM 和暦マスタ").Count)
         Assert.Empty(Rows("SELECT * FROM 対象年度"))
