@@ -930,7 +930,7 @@ Public Class FormP01
     '    sub EndButton_Click
     '--------------------------------------------------------------------------------
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     '--------------------------------------------------------------------------
     'sub form_load()

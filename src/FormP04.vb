@@ -1503,7 +1503,7 @@ Public Class FormP04
     End Sub
 
     Private Sub EndButton_Click(sender As System.Object, e As System.EventArgs) Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub FormP04_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load

@@ -1207,7 +1207,7 @@ Public Class Formm01
 
     Private Sub EndButton_Click(ByVal sender As System.Object, _
         ByVal e As System.EventArgs) Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>

@@ -725,7 +725,7 @@ Public Class Formm10
 
 
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>

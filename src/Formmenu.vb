@@ -169,8 +169,11 @@ Public Class Formmenu
             Case 0 '入力処理
                 Select Case R_MEnuNo
                     Case 0 '出納簿入力
+                        ' Each screen only closes itself; under Mono a closed modal form left undisposed is
+                        ' finalized later on another thread, where its owner's layout ends the program.
                         Newform = New Formm02
                         Newform.ShowDialog(Me)
+                        Newform.Dispose()
                     Case 1
                     Case 2 '予算額(収入)入力
                         ' OGATA_INOUT selects income (0) or expense (1) for the next screen. It
@@ -178,19 +181,23 @@ Public Class Formmenu
                         OGATA_INOUT = 0
                         Dim Newform0 As New Form002
                         Newform0.ShowDialog(Me)
+                        Newform0.Dispose()
                     Case 3 '予算額(支出)入力
                         OGATA_INOUT = 1
                         Dim Newform1 As New Form002
                         Newform1.ShowDialog(Me)
+                        Newform1.Dispose()
                     Case 4 '繰越金額入力
                         Dim Newform3 As New Form001
                         Newform3.ShowDialog(Me)
+                        Newform3.Dispose()
                         ' Carry-over amounts can change the year data, so the year is reloaded and
                         ' redisplayed. The result is not checked.
                         JFlg = File_Open()
                     Case 5 '次年度繰越処理
                         Dim Newform4 As New Form003
                         Newform4.ShowDialog(Me)
+                        Newform4.Dispose()
                         ' The next-year carry-over can move the current year, so File_Open runs
                         ' again to refresh TNendo.
                         JFlg = File_Open()
@@ -200,23 +207,28 @@ Public Class Formmenu
                     Case 0 '事業別決算書出力
                         Dim Newform6 As New FormP04
                         Newform6.ShowDialog(Me)
+                        Newform6.Dispose()
                     Case 1 '事業別予算書出力
                         Dim Newform7 As New FormP01
                         Newform7.ShowDialog(Me)
+                        Newform7.Dispose()
                     Case 2
 
                     Case 3 '出納簿出力
                         Dim Newform1 As New Formp02
                         Newform1.ShowDialog(Me)
+                        Newform1.Dispose()
                     Case 4 '費目別出力(収入)
                         OGATA_INOUT = 0
                         Dim Newform2 As New Formp03
                         Newform2.ShowDialog(Me)
+                        Newform2.Dispose()
                     Case 5 '費目別出力(支出)
                         OGATA_INOUT = 1
                         Dim Newform8 As Formp03
                         Newform8 = New Formp03
                         Newform8.ShowDialog(Me)
+                        Newform8.Dispose()
                 End Select
             Case 2 'マスタ保守
                 Select Case R_MEnuNo
@@ -224,27 +236,33 @@ Public Class Formmenu
                         OGATA_INOUT = 0
                         Dim Newform1 As New Formm01
                         Newform1.ShowDialog(Me)
+                        Newform1.Dispose()
                     Case 1 '費目マスタ(支出)保守
                         OGATA_INOUT = 1
                         Dim Newform2 As New Formm01
                         Newform2.ShowDialog(Me)
+                        Newform2.Dispose()
                     Case 2 '対象年度保守'
                         Dim Newform3 As New Formm10
                         Newform3.ShowDialog(Me)
+                        Newform3.Dispose()
                     Case 3
 
                     Case 4 '自治会名称保守'
                         Dim Newform5 As New Forms02
                         Newform5.ShowDialog(Me)
+                        Newform5.Dispose()
                     Case 5 '和暦保守'
                         Dim Newform6 As New Forms01
                         Newform6.ShowDialog(Me)
+                        Newform6.Dispose()
                 End Select
             Case 3 '随時処理'
                 Select Case R_MEnuNo
                     Case 0 'データベースバックアップ'
                         Dim Newform0 As New LBASBackUP
                         Newform0.ShowDialog(Me)
+                        Newform0.Dispose()
                     Case 1
 
                     Case 2
@@ -330,6 +348,7 @@ Public Class Formmenu
             OGATA_KEY = 0 'ライセンス違反
             Dim Newform As New FormKey
             Newform.ShowDialog(Me)
+            Newform.Dispose()
             'ライセンスキー有読込み
             If OGATA_KEY = 1 Then
                 System.Windows.Forms.Application.Exit()
@@ -457,6 +476,7 @@ Public Class Formmenu
         OGATA_KEY = 0 'ライセンス違反
         Dim Newform As New FormKey
         Newform.ShowDialog(Me)
+        Newform.Dispose()
         'ライセンスキー有読込み
         If OGATA_KEY = 1 Then
             System.Windows.Forms.Application.Exit()
@@ -483,6 +503,7 @@ Public Class Formmenu
     Private Sub NendoButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NendoButton.Click
         Dim Newform2 As New Formnen
         Newform2.ShowDialog(Me)
+        Newform2.Dispose()
         ' A zero year from Formnen keeps the current display. 年度_Dsp would otherwise blank the
         ' box.
         If G年度_S.年度 <> 0 Then

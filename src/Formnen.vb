@@ -594,7 +594,7 @@ Public Class Formnen
         ' at open, or the one last clicked. If TNendo is empty or not numeric, G年度_S stays
         ' cleared.
         Call 年度_LCopy(LBasType.G年度_S)
-        Call Me.Dispose()
+        Call Me.Close()
 
     End Sub
 
@@ -629,7 +629,7 @@ Public Class Formnen
         If Ctr = 0 Then
             Call LBasClear.年度_Clear(LBasType.G年度_S)
             Call 年度_LCopy(LBasType.G年度_S)
-            Call Me.Dispose()
+            Call Me.Close()
         End If
 
     End Sub

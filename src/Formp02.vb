@@ -871,7 +871,7 @@ Public Class Formp02
     End Sub
 
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub PriButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PriButton.Click

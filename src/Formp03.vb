@@ -1392,7 +1392,7 @@ Public Class Formp03
     '*                                                                                               *
     '*************************************************************************************************
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     '*************************************************************************************************
     '*　処理名　：印刷開始ボタン押下処理                                                             *

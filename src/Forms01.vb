@@ -791,7 +791,7 @@ Public Class Forms01
         '*    DISPOSE
         '**************************************************
         '
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub Tcode_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tcode.Enter

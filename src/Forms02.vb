@@ -366,7 +366,7 @@ Public Class Forms02
     ByVal sender As Object, _
     ByVal e As System.EventArgs) _
     Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>

@@ -92,6 +92,6 @@ Public Class LBASBackUP
     End Sub
 
     Private Sub EndButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class
