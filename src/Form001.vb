@@ -333,8 +333,9 @@ Public Class Form001
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        ' Disposing closes the form without saving.
-        Me.Dispose()
+        ' Closes the form without saving. Close, not Dispose: under Mono a modal form disposed
+        ' here leaves the menu disabled.
+        Me.Close()
     End Sub
 
     Private Sub Form001_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

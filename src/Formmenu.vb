@@ -169,8 +169,11 @@ Public Class Formmenu
             Case 0 '入力処理
                 Select Case R_MEnuNo
                     Case 0 '出納簿入力
+                        ' Each screen only closes itself; under Mono a closed modal form left undisposed is
+                        ' finalized later on another thread, where its owner's layout ends the program.
                         Newform = New Formm02
                         Newform.ShowDialog(Me)
+                        Newform.Dispose()
                     Case 1
                     Case 2 '予算額(収入)入力
                         ' OGATA_INOUT selects income (0) or expense (1) for the next screen. It
@@ -178,19 +181,23 @@ Public Class Formmenu
                         OGATA_INOUT = 0
                         Dim Newform0 As New Form002
                         Newform0.ShowDialog(Me)
+                        Newform0.Dispose()
                     Case 3 '予算額(支出)入力
                         OGATA_INOUT = 1
                         Dim Newform1 As New Form002
                         Newform1.ShowDialog(Me)
+                        Newform1.Dispose()
                     Case 4 '繰越金額入力
                         Dim Newform3 As New Form001
                         Newform3.ShowDialog(Me)
+                        Newform3.Dispose()
                         ' Carry-over amounts can change the year data, so the year is reloaded and
                         ' redisplayed. The result is not checked.
                         JFlg = File_Open()
                     Case 5 '次年度繰越処理
                         Dim Newform4 As New Form003
                         Newform4.ShowDialog(Me)
+                        Newform4.Dispose()
                         ' The next-year carry-over can move the current year, so File_Open runs
                         ' again to refresh TNendo.
                         JFlg = File_Open()
