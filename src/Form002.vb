@@ -600,7 +600,9 @@ Public Class Form002
                     ' A non-numeric entry is left unformatted and the totals are not refreshed.
                     If IsNumeric(.CurrentRow.Cells(4).Value) = True Then
                         LCFLG_S.予算額 = kanmanukiL(.CurrentRow.Cells(4).Value)
-                        Me.meidat.CurrentRow.Cells(4).Value = kanma(LCFLG_S.予算額, 11, 0)
+                        ' Mono raises CellValueChanged on every write, even of an equal value (.NET only on a
+                        ' change), so the formatted text is written back only when it differs.
+                        If Not Object.Equals(.CurrentRow.Cells(4).Value, kanma(LCFLG_S.予算額, 11, 0)) Then Me.meidat.CurrentRow.Cells(4).Value = kanma(LCFLG_S.予算額, 11, 0)
 
                         Call GRID集計()
 

@@ -568,7 +568,8 @@ Partial Public Class Formm02
 
     ''' <summary>
     ''' Normalises a value once it is stored. Writing the formatted value back to the same cell
-    ''' raises this event again for that cell.
+    ''' raises this event again for that cell; Mono raises it on every write, even of an equal
+    ''' value (.NET only on a change), so each value is written back only when it differs.
     ''' </summary>
     Private Sub meidat_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles meidat.CellValueChanged
 
@@ -603,7 +604,7 @@ Partial Public Class Formm02
                         End If
 
                         If Not Val(Format(MEISAI.起票日, "yyyy")) <= 1950 Then
-                            .CurrentRow.Cells(1).Value = Format(MEISAI.起票日, "yyyy/MM/dd")
+                            If Not Object.Equals(.CurrentRow.Cells(1).Value, Format(MEISAI.起票日, "yyyy/MM/dd")) Then .CurrentRow.Cells(1).Value = Format(MEISAI.起票日, "yyyy/MM/dd")
                         End If
                         Call List_VB(0)
 
@@ -613,7 +614,7 @@ Partial Public Class Formm02
                         If IsNumeric(.CurrentRow.Cells(3).Value) Then
                             kanmoku.款 = kanmanukiL(.CurrentRow.Cells(3).Value)
                             '入力項目を編集する
-                            .CurrentRow.Cells(3).Value = skanma(kanmoku.款, 3, 0)
+                            If Not Object.Equals(.CurrentRow.Cells(3).Value, skanma(kanmoku.款, 3, 0)) Then .CurrentRow.Cells(3).Value = skanma(kanmoku.款, 3, 0)
                         End If
                     Case 4
                         If IsNumeric(.CurrentRow.Cells(3).Value) Then
@@ -622,7 +623,7 @@ Partial Public Class Formm02
                         If IsNumeric(.CurrentRow.Cells(4).Value) Then
                             kanmoku.項 = kanmanukiL(.CurrentRow.Cells(4).Value)
                             '入力項目を編集する
-                            .CurrentRow.Cells(4).Value = skanma(kanmoku.項, 3, 0)
+                            If Not Object.Equals(.CurrentRow.Cells(4).Value, skanma(kanmoku.項, 3, 0)) Then .CurrentRow.Cells(4).Value = skanma(kanmoku.項, 3, 0)
                         End If
                     Case 8      '収入金額
                         If Trim(.CurrentRow.Cells(2).Value) <> "収入" Then
@@ -631,7 +632,7 @@ Partial Public Class Formm02
                         ' An amount on a row of the other kind is left unformatted.
                         If F_err = 0 And IsNumeric(.CurrentRow.Cells(8).Value) Then
                             MEISAI.収入金額 = kanmanukiL(.CurrentRow.Cells(8).Value)
-                            .CurrentRow.Cells(8).Value = kanma(MEISAI.収入金額, 11, 0)
+                            If Not Object.Equals(.CurrentRow.Cells(8).Value, kanma(MEISAI.収入金額, 11, 0)) Then .CurrentRow.Cells(8).Value = kanma(MEISAI.収入金額, 11, 0)
                         End If
                     Case 9      '支出金額
                         If Trim(.CurrentRow.Cells(2).Value) <> "支出" Then
@@ -639,7 +640,7 @@ Partial Public Class Formm02
                         End If
                         If F_err = 0 And IsNumeric(.CurrentRow.Cells(9).Value) Then
                             MEISAI.支出金額 = kanmanukiL(.CurrentRow.Cells(9).Value)
-                            .CurrentRow.Cells(9).Value = kanma(MEISAI.支出金額, 11, 0)
+                            If Not Object.Equals(.CurrentRow.Cells(9).Value, kanma(MEISAI.支出金額, 11, 0)) Then .CurrentRow.Cells(9).Value = kanma(MEISAI.支出金額, 11, 0)
                         End If
                 End Select
             End With
