@@ -516,7 +516,7 @@ Public Class Form001
 
             With TNendo
                 ' The steps run in order and the first non-zero MD ends the loop.
-                For IO = 0 To 3
+                For IO = 0 To 4
                     Select Case IO
                         Case 0                          '年度
                             LBasClear.繰越_Clear(DA)
@@ -534,9 +534,9 @@ Public Class Form001
                                 ' The carry-over fields are shown whether or not a row was found.
                                 MD = LBasInp.繰越_Ginput(DA)
                                 Text_DSP(DA)
-                                ' L年度_S, whose 年度 OKButton and KetButton use, changes here only
-                                ' when a carry-over row exists for the entered year. Only its 年度
-                                ' field is set at this point.
+                                ' L年度_S, whose 年度 OKButton and KetButton use, changes here when a
+                                ' carry-over row exists for the entered year, and in step 4 once the
+                                ' year is made current.
                                 If MD = 0 Then
                                     '現在の年度情報を更新
                                     L年度_S = DA_年度
