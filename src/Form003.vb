@@ -374,6 +374,9 @@ Public Class Form003
                     ' Opening the screen already writes to the database. Data_繰越Chk rewrites this
                     ' year's carry row and next year's opening carry before the user presses OK.
                     Itm = Data_繰越Chk(DA)
+                    ' The check may have rewritten this year's 繰越情報, and 更新 takes TJiKuri, so it is
+                    ' read and shown again.
+                    If Itm = 0 Then Itm = 繰越_Ginput(DA) : Call Text_DSP(DA)
 
                 Case 7
                     Call 繰越_Clear(DA)
