@@ -82,7 +82,7 @@ Public Class Forms02
 
         SQLSTRING = " SELECT * "
         SQLSTRING = SQLSTRING & " FROM " & WHERE_W
-        SQLSTRING = SQLSTRING & " WHERE 登録NO = " & DC.登録番号
+        SQLSTRING = SQLSTRING & " WHERE 登録番号 = " & DC.登録番号
 
         Try
             CONN = New OleDbConnection(DB.MDB_DBConection)
