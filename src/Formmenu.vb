@@ -262,6 +262,8 @@ Public Class Formmenu
                         End If
                 End Select
         End Select
+        ' Under Mono a dialog that ends with Me.Dispose() leaves the menu disabled; enable it again.
+        Me.Enabled = False : Me.Enabled = True
     End Sub
     Private Sub Virjyon()
         Dim mc As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -483,6 +485,7 @@ Public Class Formmenu
     Private Sub NendoButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NendoButton.Click
         Dim Newform2 As New Formnen
         Newform2.ShowDialog(Me)
+        Me.Enabled = False : Me.Enabled = True
         ' A zero year from Formnen keeps the current display. 年度_Dsp would otherwise blank the
         ' box.
         If G年度_S.年度 <> 0 Then
