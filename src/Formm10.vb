@@ -280,8 +280,10 @@ Public Class Formm10
         Dim DAN As LBasType.年度_F
         If actno <> 2 Then
             ' DAN is filled from the text boxes, not from DA, so the panel text must still hold
-            ' the checked values when this runs.
+            ' the checked values when this runs. The stored NOW_FLG is kept, so editing the
+            ' current year leaves it current.
             Call 年度_LCopy(DAN)
+            DAN.NOW_FLG = DAW.NOW_FLG
         End If
 
         If ER = 0 Then
