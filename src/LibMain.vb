@@ -120,7 +120,7 @@ Module LibMain
         End Try
     End Function
 
-    ''' <summary>入力された日付文字列を Date にする（2024/04/01、2024/4/1、2024-4-1、20240401 など）。日付でなければ S をそのまま返す。</summary>
+    ''' <summary>入力された日付文字列を Date にする（2024/04/01、2024/4/1、2024-4-1、20240401 など）。日付でなければ "" を返す（呼び出し側は空欄として日付エラーにする）。</summary>
     Public Function strDate(ByVal S As String) As Object
         Dim W As String = Trim(S & "")
         If W Like "########" Then W = Mid(W, 1, 4) & "/" & Mid(W, 5, 2) & "/" & Mid(W, 7, 2)
@@ -128,11 +128,11 @@ Module LibMain
         Dim A() As String = Split(W, "/")
         If A.Length = 3 AndAlso A(0) Like "####" AndAlso (A(1) Like "#" OrElse A(1) Like "##") AndAlso (A(2) Like "#" OrElse A(2) Like "##") Then
             Dim Y As Integer = CInt(Val(A(0))), M As Integer = CInt(Val(A(1))), D As Integer = CInt(Val(A(2)))
-            If Y < 1 OrElse M < 1 OrElse M > 12 OrElse D < 1 OrElse D > Date.DaysInMonth(Y, M) Then Return S
+            If Y < 1 OrElse M < 1 OrElse M > 12 OrElse D < 1 OrElse D > Date.DaysInMonth(Y, M) Then Return ""
             Return New Date(Y, M, D)
         End If
         If IsDate(S) Then Return CDate(S).Date
-        Return S
+        Return ""
     End Function
 
     ''' <summary>和暦の開始日から開始西暦（年）を返す。</summary>
