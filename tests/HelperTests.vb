@@ -1,4 +1,4 @@
-''' <summary>HELP and the report runtime tool, which start outside programs (issue 3).</summary>
+''' <summary>HELP and the report runtime tool, which start outside programs, and the date helpers behind a date box (issue 3).</summary>
 Public Class HelperTests
     Private Shared Function Logged(Target As String, Act As Action) As String
         Dim Log As String = IO.Path.Combine(G_PATH, "called.log")
@@ -41,5 +41,19 @@ Public Class HelperTests
             Assert.Contains("CryRepo/CRRedist2008_x86.msi", Asked)
         End Using
         Assert.Single(Messages)
+    End Sub
+    <Fact>
+    Public Sub AStartDateTypedAsDigitsFillsTheEndOneYearLessADay()
+        FreshData()
+        Using F As New Formm10
+            F.Show()
+            Ui.Handle(F, "NewButton_Click")
+            F.TStnendo.Text = "20240401"
+            F.Tednendo.Text = ""
+            Ui.Handle(F, "TStnendo_PreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Return))
+            Assert.Equal(#2024/04/01#, CDate(F.TStnendo.Text))
+            Assert.Equal(#2025/03/31#, CDate(F.Tednendo.Text))
+        End Using
+        Assert.Empty(Messages)
     End Sub
 End Class
