@@ -6,39 +6,32 @@ Imports JetStandIn
 Namespace dao
 
     Public Enum RecordsetTypeEnum
-        dbOpenTable = 1
-        dbOpenDynamic = 16
         dbOpenDynaset = 2
-        dbOpenSnapshot = 4
-        dbOpenForwardOnly = 8
     End Enum
 
     Public Class DBEngine
         ' Throws when the file is missing; the Database holds no open file.
-        Public Function OpenDatabase(Name As String, Optional Options As Object = Nothing,
-                                     Optional [ReadOnly] As Object = Nothing, Optional Connect As Object = Nothing) As Database
+        Public Function OpenDatabase(Name As String) As Database
             If Not IO.File.Exists(Jet.ResolvePath(Name)) Then Throw Jet.MissingFile(Name)
             Return New Database(Name)
         End Function
     End Class
 
     Public Class Database
-        Public ReadOnly Property Name As String
+        Private ReadOnly Name As String
 
         Friend Sub New(path As String)
             Name = path
         End Sub
 
         ' Throws (with 見つかりません) when the table does not exist.
-        Public Function OpenRecordset(Name As String, Optional Type As Object = Nothing,
-                                      Optional Options As Object = Nothing, Optional LockEdit As Object = Nothing) As Recordset
+        Public Function OpenRecordset(Table As String, Type As RecordsetTypeEnum) As Recordset
             Dim cols As String() = Nothing
-            Dim src = If(Name.Trim().StartsWith("SELECT", StringComparison.OrdinalIgnoreCase), Name, "SELECT * FROM [" & Name.Trim("["c, "]"c) & "] WHERE 0 = 1")
-            Jet.RunQuery(Me.Name, src, Nothing, cols)
-            Return New Recordset(Name, cols)
+            Jet.RunQuery(Name, "SELECT * FROM [" & Table.Trim("["c, "]"c) & "] WHERE 0 = 1", Nothing, cols)
+            Return New Recordset
         End Function
 
-        Public Sub Execute(Query As String, Optional Options As Object = Nothing)
+        Public Sub Execute(Query As String)
             Jet.RunNonQuery(Name, Query, Nothing)
         End Sub
 
@@ -47,27 +40,15 @@ Namespace dao
     End Class
 
     Public Class Recordset
-        Public ReadOnly Property Name As String
-        Public ReadOnly Property Fields As New List(Of Field)
-
-        Friend Sub New(name As String, cols As String())
-            Me.Name = name
-            For Each c In cols
-                Fields.Add(New Field With {.Name = c})
-            Next
-        End Sub
-
         Public Sub Close()
         End Sub
     End Class
 
+    ' Declared by the program, never used.
     Public Class Field
-        Public Property Name As String
-        Public Property Value As Object
     End Class
 
     Public Class TableDef
-        Public Property Name As String
     End Class
 
 End Namespace

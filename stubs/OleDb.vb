@@ -7,7 +7,6 @@ Imports JetStandIn
 Namespace System.Data.OleDb
 
     Public Class OleDbConnection
-        Implements IDisposable
         Public Property ConnectionString As String = ""
         Friend IsOpen As Boolean
 
@@ -40,10 +39,6 @@ Namespace System.Data.OleDb
         Public Sub Close()
             IsOpen = False
         End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
     End Class
 
     Public Class OleDbTransaction
@@ -52,14 +47,6 @@ Namespace System.Data.OleDb
     Public Class OleDbParameter
         Public Property ParameterName As String
         Public Property Value As Object
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(name As String, value As Object)
-            ParameterName = name
-            Me.Value = value
-        End Sub
     End Class
 
     ' Jet binds parameters by position; the names are ignored.
@@ -67,29 +54,10 @@ Namespace System.Data.OleDb
         Friend ReadOnly List As New List(Of OleDbParameter)
 
         Public Function AddWithValue(parameterName As String, value As Object) As OleDbParameter
-            Return Add(New OleDbParameter(parameterName, value))
+            Dim P As New OleDbParameter With {.ParameterName = parameterName, .Value = value}
+            List.Add(P)
+            Return P
         End Function
-
-        Public Function Add(p As OleDbParameter) As OleDbParameter
-            List.Add(p)
-            Return p
-        End Function
-
-        Public Sub Clear()
-            List.Clear()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As OleDbParameter
-            Get
-                Return List(index)
-            End Get
-        End Property
 
         Friend Function Values() As List(Of Object)
             Return List.ConvertAll(Function(p) p.Value)
@@ -97,7 +65,6 @@ Namespace System.Data.OleDb
     End Class
 
     Public Class OleDbCommand
-        Implements IDisposable
         Public Property CommandText As String = ""
         Public Property CommandTimeout As Integer = 30   ' kept, not passed on
         Public Property Connection As OleDbConnection
@@ -137,17 +104,9 @@ Namespace System.Data.OleDb
             Return New OleDbDataReader(names, rows)
         End Function
 
-        Public Function ExecuteScalar() As Object
-            Dim r = ExecuteReader()
-            Return If(r.Read(), r(0), Nothing)
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     Public Class OleDbDataReader
-        Implements IDisposable
         Private ReadOnly names As String()
         Private ReadOnly rows As List(Of Object())
         Private pos As Integer = -1
@@ -164,12 +123,6 @@ Namespace System.Data.OleDb
             Return pos < rows.Count
         End Function
 
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return rows.Count > 0
-            End Get
-        End Property
-
         Public ReadOnly Property FieldCount As Integer
             Get
                 Return names.Length
@@ -180,20 +133,16 @@ Namespace System.Data.OleDb
             Return names(i)
         End Function
 
-        Public Function GetOrdinal(name As String) As Integer
+        Private Function GetOrdinal(name As String) As Integer
             For i = 0 To names.Length - 1
                 If String.Equals(names(i), name, StringComparison.OrdinalIgnoreCase) Then Return i
             Next
             Throw New IndexOutOfRangeException(name)
         End Function
 
-        Public Function GetValue(i As Integer) As Object
+        Private Function GetValue(i As Integer) As Object
             If pos < 0 OrElse pos >= rows.Count Then Throw New InvalidOperationException("No data exists for the row/column.")
             Return rows(pos)(i)
-        End Function
-
-        Public Function IsDBNull(i As Integer) As Boolean
-            Return TypeOf GetValue(i) Is DBNull
         End Function
 
         Default Public ReadOnly Property Item(name As String) As Object
@@ -210,16 +159,6 @@ Namespace System.Data.OleDb
 
         Public Sub Close()
             closed = True
-        End Sub
-
-        Public ReadOnly Property IsClosed As Boolean
-            Get
-                Return closed
-            End Get
-        End Property
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
         End Sub
     End Class
 

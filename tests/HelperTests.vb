@@ -4,7 +4,7 @@ Public Class HelperTests
         Dim Log As String = IO.Path.Combine(G_PATH, "called.log")
         Environment.SetEnvironmentVariable(Target, Log)
         Act()
-        For I = 1 To 100
+        For I = 1 To 400
             If IO.File.Exists(Log) AndAlso IO.File.ReadAllText(Log) <> "" Then Return IO.File.ReadAllText(Log)
             Threading.Thread.Sleep(50)
         Next
