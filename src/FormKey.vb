@@ -26,24 +26,16 @@ Public Class FormKey
             .MaxLength = 30
             .ImeMode = System.Windows.Forms.ImeMode.Disable
         End With
-        With OKButton
-            .Font = Fnt
-            .Location = New System.Drawing.Point(20, 90)
-            .Size = New System.Drawing.Size(120, 40)
-            .Text = "登 録"
-        End With
-        With TrialButton
-            .Font = Fnt
-            .Location = New System.Drawing.Point(160, 90)
-            .Size = New System.Drawing.Size(120, 40)
-            .Text = "試 用"
-        End With
-        With EndButton
-            .Font = Fnt
-            .Location = New System.Drawing.Point(300, 90)
-            .Size = New System.Drawing.Size(120, 40)
-            .Text = "終 了"
-        End With
+        Dim I As Integer = 0
+        For Each B As Button In New Button() {OKButton, TrialButton, EndButton}
+            B.Font = Fnt
+            B.Location = New System.Drawing.Point(20 + I * 140, 90)
+            B.Size = New System.Drawing.Size(120, 40)
+            I = I + 1
+        Next
+        OKButton.Text = "登 録"
+        TrialButton.Text = "試 用"
+        EndButton.Text = "終 了"
         Me.ClientSize = New System.Drawing.Size(440, 150)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
