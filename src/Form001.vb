@@ -333,8 +333,7 @@ Public Class Form001
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        ' Closes the form without saving. Close, not Dispose: under Mono a modal form disposed
-        ' here leaves the menu disabled.
+        ' Closes the form without saving.
         Me.Close()
     End Sub
 

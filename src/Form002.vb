@@ -581,7 +581,6 @@ Public Class Form002
     End Sub
 
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        ' Close, not Dispose: under Mono a modal form disposed here leaves the menu disabled.
         Me.Close()
 
     End Sub

@@ -811,7 +811,6 @@ Public Class Form003
     '******************************************************************************
 
     Private Sub EndButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        ' Close, not Dispose: under Mono a modal form disposed here leaves the menu disabled.
         Call Me.Close()
     End Sub
 

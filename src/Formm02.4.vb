@@ -868,7 +868,6 @@ Partial Public Class Formm02
         EndButton.CausesValidation = False
     End Sub
     Private Sub EndButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EndButton.Click
-        ' Close, not Dispose: under Mono a modal form disposed here leaves the menu disabled.
         Me.Close()
     End Sub
 
