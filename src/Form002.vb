@@ -256,7 +256,10 @@ Public Class Form002
     Private Sub Grid_Clear(ByVal H_LEVEL As Integer)
         With meidat
             ' Both columns and rows are dropped, so Grid_Set rebuilds the whole layout on every
-            ' reload.
+            ' reload. The current cell is let go first: left on the new row (after Enter on the
+            ' last item), Mono keeps the grid editing that row through the clear, adds no new row
+            ' when the columns return, and takes the last item loaded for it.
+            .CurrentCell = Nothing
             .Columns.Clear()
             .Rows.Clear()
         End With

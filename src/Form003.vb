@@ -135,9 +135,10 @@ Public Class Form003
                 Case 1
                     DH.費目翌年繰越額 = DH.費目前年繰越額 + DH.費目収入金額 - DH.費目支出金額
                     ' The user is asked only when both the income and the expense totals are
-                    ' nonzero. If either is zero, the loop goes on to rewrite the carry rows
-                    ' without asking. Example: 200,000 + 800,000 - 650,000 = 350,000 against a
-                    ' stored 340,000 raises the question.
+                    ' nonzero. With both zero no settlement has been made and 更新 is disabled.
+                    ' If one is zero, the loop goes on to rewrite the carry rows without asking.
+                    ' Example: 200,000 + 800,000 - 650,000 = 350,000 against a stored 340,000
+                    ' raises the question.
                     If DH.費目翌年繰越額 <> DA.翌年繰越額 And DH.費目収入金額 <> 0 And DH.費目支出金額 <> 0 Then
                         If MsgBox("繰越額に相違があります。" & vbLf _
                             & kanma(DH.費目翌年繰越額, 11, 0) & vbLf _
@@ -147,10 +148,10 @@ Public Class Form003
                             + MsgBoxStyle.DefaultButton2, "確認") <> MsgBoxResult.Yes Then
                             ' 99 ends the loop below, so neither carry row is written.
                             ITM1 = 99
-                        ElseIf DH.費目収入金額 = 0 And DH.費目支出金額 = 0 Then
-                            OKButton.Enabled = False
-                            MsgBox("決算処理はされていません。", MsgBoxStyle.Exclamation, "メッセージ")
                         End If
+                    ElseIf DH.費目収入金額 = 0 And DH.費目支出金額 = 0 Then
+                        OKButton.Enabled = False
+                        MsgBox("決算処理はされていません。", MsgBoxStyle.Exclamation, "メッセージ")
                     End If
                 Case 2
                     Call 繰越_Clear(DT)

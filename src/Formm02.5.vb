@@ -743,6 +743,7 @@ Partial Public Class Formm02
                             ' returns 0.
                             If F_err = 0 Then
                                 Call Grid_DELSet(G_ROW)
+                                Call GRID集計()
                                 Call Data_更新(MEISAI)
                             End If
 

@@ -80,10 +80,12 @@ Public Class InputTests
             Click(F, 3, 0, MouseButtons.Right)
             Assert.Contains("登録番号 1 の情報を削除しますか？", Messages)
             Assert.Equal("切手代", F.meidat(7, 0).Value)
+            ' the totals and balances are those of the remaining row
+            Assert.Equal({"0", "4,500", "5,500", "5,500"}, {Trim(F.TInGak.Text), Trim(F.TOutGak.Text), Trim(F.TJiKuri.Text), Trim(F.meidat(10, 0).Value)})
         End Using
         S = Slips()
         Assert.Equal(1, S.Count)
-        Assert.Equal({1, "切手代"}, {S(0)("登録番号"), Trim(S(0)("摘要"))})
+        Assert.Equal({1, "切手代", 5500}, {S(0)("登録番号"), Trim(S(0)("摘要")), S(0)("差引残額")})
     End Sub
 
     <Fact>
@@ -168,7 +170,10 @@ Public Class InputTests
             F.meidat.CurrentCell = F.meidat(4, 1)
             F.meidat(4, 1).Value = "25000"
             Assert.Equal("35,000", Trim(F.TYosan.Text))
+            ' Enter on the last item moves to the new row; the reloaded grid still shows every item
+            F.meidat.CurrentCell = F.meidat(4, 2)
             Ui.Handle(F, "OKButton_MouseDown", Ui.LeftDown)
+            Assert.Equal({"一般会費", "35,000"}, {F.meidat(3, 1).Value, Trim(F.TYosan.Text)})
         End Using
         OGATA_INOUT = 1
         Using F As New Form002
@@ -270,11 +275,17 @@ Public Class InputTests
     End Sub
 
     <Fact>
-    Public Sub NextYearChecksTheDates()
+    Public Sub NextYearChecksTheSettlementAndTheDates()
         Master()
         Using F As New Form003
             F.Show()
-            Assert.Empty(Messages)
+            Assert.Equal({"決算処理はされていません。"}, Messages)
+            Assert.False(F.OKButton.Enabled)
+        End Using
+        Master(Kessan:=True)
+        Using F As New Form003
+            F.Show()
+            Messages.Clear()
             F.THani1.Text = "2024/03/31"
             Ui.Handle(F, "OKButton_Click")
             F.THani1.Text = "2025/03/31"
@@ -295,6 +306,6 @@ Public Class InputTests
                 Assert.True(M.Enabled)
             Next
         End Using
-        Assert.Empty(Messages)
+        Assert.Equal({"決算処理はされていません。"}, Messages)
     End Sub
 End Class
