@@ -676,17 +676,17 @@ Public Class Formm01
 
         If actno <> 2 Then
             Call Data_Copy(Read_Data)
+            ' The carry-over clear runs before the update or insert; reversing the order would
+            ' apply it after this record is written. Only the write's result is returned.
+            If Read_Data.前年繰越費目 <> 0 Then
+                Call LBasUPD.費目繰越CLEAR_GUPD(Read_Data)
+            End If
         End If
 
         If intRtn = 0 Then
             If actno = 2 Then
                 intRtn = LBaseDel.費目_GDEL(Wk_Data)
             Else
-                ' The carry-over clear runs before the update; reversing the order would apply it
-                ' after this record is written. Only the update's result is returned.
-                If Read_Data.前年繰越費目 <> 0 Then
-                    intRtn = LBasUPD.費目繰越CLEAR_GUPD(Read_Data)
-                End If
                 intRtn = LBasUPD.費目_GUPD(Read_Data)
             End If
         Else

@@ -139,7 +139,10 @@ Public Class MasterTests
             F.Out_Chk.Checked = False
             If InOut = 0 Then F.Kuri_Chk.Checked = True
             SaveItem(F, "1", "会費", "2", "特別会費", "30000")
+            ' a new carry-over item takes the flag from the other
+            If InOut = 0 Then F.Kuri_Chk.Checked = True
             SaveItem(F, "2", "雑収入", "1", "利息", "100")
+            Assert.Equal({0, 0, 1 - InOut}, Rows("SELECT 前年繰越費目 FROM 費目マスタ ORDER BY 款, 項").Select(Function(x) CInt(x("前年繰越費目"))))
             Assert.Equal(3, Lines(F.meidat))
             ClickRow(F, F.meidat, 0, "meidat_CellClick")
             Assert.Equal("一般会費", F.TName2.Text)
@@ -155,7 +158,6 @@ Public Class MasterTests
         Assert.Equal({"普通会費", "特別会費"}, R.Select(Function(x) Trim(x("項費目名"))))
         Assert.Equal({150000L, 30000L}, R.Select(Function(x) CLng(x("予算額"))))
         Assert.Equal({1, 0}, R.Select(Function(x) CInt(x("出力"))))
-        Assert.Equal({0, 1 - InOut}, R.Select(Function(x) CInt(x("前年繰越費目"))))
         Assert.Empty(Rows("SELECT * FROM 費目マスタ WHERE 入出 <> " & InOut))
         Assert.Equal({"費目名情報  2 1利息" & vbLf & "を削除しますか。"}, Messages.Skip(1))
     End Sub
