@@ -97,6 +97,7 @@ Module ExlBas
             ER_String = ""
 
         Catch eX As Exception
+            If EXLconn IsNot Nothing Then EXLconn.Close()
             OLEEXCELSQL = 1
             ER_String = eX.Message
 
@@ -349,6 +350,7 @@ Module ExlBas
         Catch eX As Exception
 
 
+            EXLconn.Close()
             出納明細EXL_GINS = 1
 
             ER_String = eX.Message
