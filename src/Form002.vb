@@ -181,6 +181,7 @@ Public Class Form002
         Dim EDA As String = ""
         Dim EFA As String = ""
         Dim ERR_STR As String = ""
+        Dim RET As Integer = 0
         D_FLG.予算額 = 0
         With meidat
             For I = 0 To .RowCount - 1
@@ -223,14 +224,15 @@ Public Class Form002
                 ' Rows with 款 or 項 equal to 0 are never saved.
                 If D_FLG.款 <> 0 And D_FLG.項 <> 0 Then
                     ' A result of 0 from the lookup means the row exists and is updated; any other
-                    ' result inserts it. The function returns only the last saved row's result, or
-                    ' 0 when no row qualifies.
-                    Data_Act = LBasInp.費目_Ginput(D_FLG)
-                    If Data_Act = 0 Then
-                        Data_Act = LBasUPD.費目_GUPD(更新目)
+                    ' result inserts it. The function returns the last nonzero save result, or
+                    ' 0 when every qualifying row saved or no row qualifies.
+                    RET = LBasInp.費目_Ginput(D_FLG)
+                    If RET = 0 Then
+                        RET = LBasUPD.費目_GUPD(更新目)
                     Else
-                        Data_Act = LBasIns.費目_GINS(更新目)
+                        RET = LBasIns.費目_GINS(更新目)
                     End If
+                    If RET <> 0 Then Data_Act = RET
 
                 End If
             Next
@@ -456,6 +458,8 @@ Public Class Form002
             LOOP_FLG.ER_String = ""
         Catch ex As Exception
             READERR = 1
+            If DREAD IsNot Nothing Then DREAD.Close()
+            If DBACT IsNot Nothing Then DBACT.Close()
             LOOP_FLG.ER_String = ex.Message
             MessageBox.Show(LOOP_FLG.ER_String, "メッセージ")
         End Try
@@ -525,6 +529,7 @@ Public Class Form002
 
                 Case 6
                     予算_Dsp(FLG) 'データ表示
+                    Call GRID集計()
 
             End Select
 
