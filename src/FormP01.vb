@@ -279,6 +279,8 @@ Public Class FormP01
             MessageBox.Show(I586.ER_String, "メッセージ")
 
 
+            If oleDbDr IsNot Nothing Then oleDbDr.Close()
+            If oleDbConn IsNot Nothing Then oleDbConn.Close()
         End Try
         Data_Yread = r
         Exit Function
@@ -446,6 +448,8 @@ Public Class FormP01
             I586.ER_String = ex.Message
             '実行時メッセージ
             MessageBox.Show(I586.ER_String, "メッセージ")
+            If oleDbDr IsNot Nothing Then oleDbDr.Close()
+            If oleDbConn IsNot Nothing Then oleDbConn.Close()
         End Try
         Data_Set = r
         Exit Function
@@ -641,6 +645,8 @@ Public Class FormP01
             '実行時メッセージ
             MessageBox.Show(I586.ER_String, "メッセージ")
 
+            If oleDbDr IsNot Nothing Then oleDbDr.Close()
+            If oleDbConn IsNot Nothing Then oleDbConn.Close()
         End Try
         Data_PSet = r
         Exit Function
