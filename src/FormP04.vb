@@ -847,6 +847,7 @@ Public Class FormP04
                         費目_Clear(SyugoData)
                     End If
                     HikaWork.入出 = Wrk.入出
+                    HikaWork.款 = -1
                 End If
                 ' Only the first 項 of each 款 carries the 款 budget, settled amount and name. Later
                 ' 項 rows of the same 款 are zeroed, so each 款 amount is counted once in the 合計.
@@ -1608,8 +1609,6 @@ Public Class FormP04
                 Exit For
             End If
         Next
-
-        Retcd = Data_PSet(DA)
 
         If Retcd = -9999 Then
             MsgBox("ユーザーにより中止されました。", MsgBoxStyle.Exclamation, "メッセージ")
