@@ -134,14 +134,14 @@ Module FormSrv
                         RREC.年号NO = I
                         RREC.和暦名 = "昭和"
                         Dtbegin = CDate("1926/12/25")
-                        Dtend = CDate("1989/01/06")
+                        Dtend = CDate("1989/01/07")
                         RREC.開始西暦 = CDate(Format(Dtbegin, "yyyy/MM/dd"))
                         RREC.終了西暦 = CDate(Format(Dtend, "yyyy/MM/dd"))
                         RREC.西暦 = 1925
                     Case 4
                         RREC.年号NO = I
                         RREC.和暦名 = "平成"
-                        Dtbegin = CDate("1989/01/07")
+                        Dtbegin = CDate("1989/01/08")
                         Dtend = CDate("2019/04/30")
                         RREC.開始西暦 = CDate(Format(Dtbegin, "yyyy/MM/dd"))
                         RREC.終了西暦 = CDate(Format(Dtend, "yyyy/MM/dd"))
@@ -253,6 +253,7 @@ ERR_R:
         Catch ex As Exception
             RCOD = 1
             E_String = ex.Message
+            If Oleconnection IsNot Nothing Then Oleconnection.Close()
             ' Absence is detected only by matching the Japanese or English provider message text,
             ' so a provider with other wording returns 99 instead of 0.
             If (InStr(E_String, "見つかりません") <> 0) Or (InStr(E_String, "Could not find file") <> 0) Then LRsu = 0
@@ -300,6 +301,7 @@ ERR_R:
         Catch ex As Exception
             RCOD = 1
             E_String = ex.Message
+            If Oleconnection IsNot Nothing Then Oleconnection.Close()
             If (InStr(E_String, "見つかりません") <> 0) Or (InStr(E_String, "Could not find file") <> 0) Then LRsu = 0
         End Try
         Return LRsu
@@ -333,7 +335,7 @@ ERR_R:
                                 RC = LBASDBDAO00.和暦DAO_Open(SQL, 1)
                                 If RC = 0 Then
                                     RC = LBASDBDAO00.和暦DAO_Open(SQL, 0)
-                                    RC = 和暦基本_Set()
+                                    If RC = 0 Then RC = 和暦基本_Set()
                                 End If
                             End If
                         End If
@@ -454,7 +456,7 @@ ERR_R:
                         N = Table_Set()
                 End Select
             End If
-            If N <> 0 Then Exit For
+            If N <> 0 Or RCOD <> 0 Then Exit For
         Next
 
         If (N = 0 And RCOD = 0) = False Then RCOD = 1
@@ -518,6 +520,7 @@ ERR_R:
         Catch ex As Exception
             RETCOD = 1
             ER_String = ex.Message
+            If oleconnection IsNot Nothing Then oleconnection.Close()
         End Try
         Return RETCOD
     End Function
@@ -548,6 +551,7 @@ ERR_R:
         Catch ex As Exception
             RETCOD = 1
             ER_String = ex.Message
+            If oleconnection IsNot Nothing Then oleconnection.Close()
         End Try
         Return RETCOD
     End Function
@@ -635,7 +639,7 @@ ERR_R:
             nerror = ex.GetHashCode
             DA.ER_String = ex.Message
             If InStr(DA.ER_String, "存在") = 0 And InStr(DA.ER_String, "already") = 0 Then
-                Dim Lmsg As String = "[" & DA.MSourceName & "]" & Space(1) & DA.ER_String
+                Dim Lmsg As String = "[" & DA.WKMSourceName & "]" & Space(1) & DA.ER_String
                 MsgBox(Lmsg, MsgBoxStyle.Exclamation, "メッセージ")
             Else
                 RC = 0
