@@ -131,13 +131,8 @@ Partial Public Class Formm02
 
                     .CurrentRow.Cells(4).Value = LibMain.skanma(CStr(FKTRK0.項), 3, 0)
                     .CurrentRow.Cells(6).Value = Trim(FKTRK0.項費目名)
-                    ' Cell 7 keeps any text already in it, and the 項 name is added on the end.
-                    ' Running the lookup twice on the same row adds the name twice.
-                    If Len(Trim(.CurrentRow.Cells(7).Value)) > 0 Then
-                        .CurrentRow.Cells(7).Value += Trim(FKTRK0.項費目名)
-                    Else
-                        .CurrentRow.Cells(7).Value = Trim(FKTRK0.項費目名)
-                    End If
+                    ' Cell 7 is set to the 項 name, replacing any text already in it.
+                    .CurrentRow.Cells(7).Value = Trim(FKTRK0.項費目名)
                 End With
             End If
 
@@ -245,10 +240,8 @@ Partial Public Class Formm02
             RtCd = 0
 
         Else
-            ' The result of the lookup is not passed on: once both checks pass, this function
-            ' always returns 0, whether or not a record was found. Only a zero year or a zero 款
-            ' returns 1.
-            RtCd = 0
+            ' When no record is found, the lookup's own code is returned.
+            Return RtCd
 
         End If
 
