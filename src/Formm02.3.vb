@@ -112,6 +112,8 @@ Partial Public Class Formm02
             Catch ex As Exception
                 Key_Count = 1
                 HM.ER_String = ex.Message
+                If csr IsNot Nothing Then csr.Close()
+                If ADOconection IsNot Nothing Then ADOconection.Close()
                 MessageBox.Show(HM.ER_String, "メッセージ")
 
             End Try
@@ -209,6 +211,8 @@ Partial Public Class Formm02
             Catch ex As Exception
                 Key_Count = 1
                 HM.ER_String = ex.Message
+                If csr IsNot Nothing Then csr.Close()
+                If ADOconection IsNot Nothing Then ADOconection.Close()
                 MessageBox.Show(HM.ER_String, "メッセージ")
 
             End Try
@@ -470,6 +474,7 @@ Partial Public Class Formm02
                     .Columns(Index).ReadOnly = True
 
                 Next Index
+                .Columns(SCNT + 1).ReadOnly = True
 
 
                 Call 入出_LSet()
@@ -670,6 +675,7 @@ Partial Public Class Formm02
                     End Select
 
                 Next Index
+                .Columns(SCNT + 1).ReadOnly = True
 
 
                 Call 入出_Set()
@@ -810,12 +816,14 @@ Partial Public Class Formm02
 
                 SEQ = 3
 
+                HM.款 = 0
                 If IsNumeric(.Item(SEQ, LCOM).Value) = True Then
                     HM.款 = kanmanukiL(.Item(SEQ, LCOM).Value)
                 End If
 
                 SEQ = 4
 
+                HM.項 = 0
                 If IsNumeric(.Item(SEQ, LCOM).Value) = True Then
                     HM.項 = kanmanukiL(.Item(SEQ, LCOM).Value)
                 End If
