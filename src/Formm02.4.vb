@@ -131,9 +131,9 @@ Partial Public Class Formm02
                     worT = wt.差引残額
                 End If
 
-                ' Stored 登録番号 values are replaced by the 1-based read position (1, 2, 3, …) before
-                ' Grid_ADD, so gaps in the stored numbers do not carry into wt.
-                wt.登録番号 = S_ADDT
+                ' Stored 登録番号 values are kept as read, so grid rows match their stored entries. Only
+                ' a missing (0) value takes the 1-based read position (1, 2, 3, …) before Grid_ADD.
+                If wt.登録番号 = 0 Then wt.登録番号 = S_ADDT
                 S_ADDT = S_ADDT + 1
                 Call Grid_ADD(wt)
 
@@ -161,6 +161,9 @@ Partial Public Class Formm02
             DpFLG = 1
             wt.ER_String = E.Message
             MessageBox.Show(wt.ER_String, "メッセージ")
+        Finally
+            If WMyReader IsNot Nothing Then WMyReader.Close()
+            If MyConnection IsNot Nothing Then MyConnection.Close()
         End Try
 
 
@@ -304,6 +307,9 @@ Partial Public Class Formm02
             DpFLG = 1
             wt.ER_String = E.Message
             MessageBox.Show(wt.ER_String, "メッセージ")
+        Finally
+            If WMyReader IsNot Nothing Then WMyReader.Close()
+            If MyConnection IsNot Nothing Then MyConnection.Close()
         End Try
 
         Data_LMRead = DpFLG
