@@ -292,8 +292,8 @@ Partial Public Class Formm02
                                 '日付に変換した時エラーが
                                 If Date.TryParse(strDate, _
                                     tempdate) Then
-                                    W_STR = Date.Parse(e.Value.ToString()).ToShortDateString
-                                    e.Value = Date.Parse(e.Value.ToString()).ToShortDateString
+                                    W_STR = tempdate.ToShortDateString
+                                    e.Value = tempdate.ToShortDateString
 
                                     'e.ParsingApplied = 日付に変換された内容がセットされます
                                     e.ParsingApplied = True
@@ -528,7 +528,7 @@ Partial Public Class Formm02
     End Sub
 
     ''' <summary>
-    ''' Reads the choice from row SROW, but sets the read-only state on the current row, and returns
+    ''' Reads the choice from row SROW, sets the read-only state on that same row, and returns
     ''' 0, 1 or -1.
     ''' </summary>
     Private Function 入出_CHK(ByVal SROW As Integer) As Integer
@@ -543,17 +543,17 @@ Partial Public Class Formm02
 
             Select Case Trim(G_WK)
                 Case "収入"
-                    .CurrentRow.Cells(8).ReadOnly = False
-                    .CurrentRow.Cells(9).ReadOnly = True
+                    .Rows(SROW).Cells(8).ReadOnly = False
+                    .Rows(SROW).Cells(9).ReadOnly = True
                     入出_CHK = 0
                 Case "支出"
-                    .CurrentRow.Cells(8).ReadOnly = True
-                    .CurrentRow.Cells(9).ReadOnly = False
+                    .Rows(SROW).Cells(8).ReadOnly = True
+                    .Rows(SROW).Cells(9).ReadOnly = False
                     入出_CHK = 1
                 ' With neither choice, both amount columns are locked.
                 Case Else
-                    .CurrentRow.Cells(8).ReadOnly = True
-                    .CurrentRow.Cells(9).ReadOnly = True
+                    .Rows(SROW).Cells(8).ReadOnly = True
+                    .Rows(SROW).Cells(9).ReadOnly = True
                     入出_CHK = -1
             End Select
 
