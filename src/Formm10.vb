@@ -216,10 +216,11 @@ Public Class Formm10
 
         SQL = SQL & " ORDER BY 年度 "
 
+        Dim CNS As System.Data.OleDb.OleDbConnection = Nothing
+        Dim DR As System.Data.OleDb.OleDbDataReader = Nothing
         Try
-            Dim CNS As New System.Data.OleDb.OleDbConnection(mdb.MDB_DBConection)
+            CNS = New System.Data.OleDb.OleDbConnection(mdb.MDB_DBConection)
             Dim CMD As New System.Data.OleDb.OleDbCommand(SQL, CNS)
-            Dim DR As System.Data.OleDb.OleDbDataReader
 
             ' A CommandTimeout of 0 makes the command wait with no time limit.
             CMD.CommandTimeout = 0
@@ -244,6 +245,8 @@ Public Class Formm10
             DA.ER_String = ""
 
         Catch exp As Exception
+            If DR IsNot Nothing Then DR.Close()
+            If CNS IsNot Nothing Then CNS.Close()
             RecordCount = 1
             DA.ER_String = exp.Message
             MessageBox.Show(DA.ER_String, "メッセージ")
