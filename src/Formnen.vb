@@ -99,6 +99,7 @@ Public Class Formnen
         LN = ""
         ' With FullRowSelect, a cell click selects its row. If nothing is selected, DA.年度 stays 0
         ' from the clear, and TNendo is left unchanged.
+        If e.RowIndex < 0 Then Exit Sub
         ReCnt = meidat.Rows.GetRowCount(DataGridViewElementStates.Selected)
         Call LBasClear.年度_Clear(DA)
 
