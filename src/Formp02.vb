@@ -200,6 +200,8 @@ Public Class Formp02
             KA.ER_String = ""
         Catch ErrMsg
             J = 1
+            If OleDr IsNot Nothing Then OleDr.Close()
+            If OleCnn IsNot Nothing Then OleCnn.Close()
             KA.ER_String = ErrMsg.Message
             System.Windows.Forms.MessageBox.Show(KA.ER_String, "メッセージ")
         End Try
@@ -257,6 +259,10 @@ Public Class Formp02
         '印刷データ
         T_NO = 1
         RTN_CD = ExCel_Aloc(BookName)
+        If FA.Exc_FLG <> 0 And RTN_CD <> 0 Then
+            MsgBox("EXCELファイルを開けません。", MsgBoxStyle.Exclamation, "メッセージ")
+            Return RTN_CD
+        End If
         FA.頁NO = 1
         RTN_CD = Front_Read(FA, LA, T_NO, I, BookName)
         Call LBasClear.明細_Clear(PA)
@@ -398,6 +404,8 @@ Public Class Formp02
             KA.ER_String = ""
         Catch ErrMsg
             RTN_CD = 1
+            If OleDr IsNot Nothing Then OleDr.Close()
+            If OleCnn IsNot Nothing Then OleCnn.Close()
             KA.ER_String = ErrMsg.Message
             System.Windows.Forms.MessageBox.Show(KA.ER_String, "メッセージ")
         End Try
