@@ -209,14 +209,18 @@ Public Class Forms01
         End With
         With TStart
             ' Dates with a year of 1800 or less, such as the year-1 empty value, are not shown.
-            ' The box then keeps whatever text it already had.
+            ' The box is then left empty.
             If Val(Format(DA.開始西暦, "yyyy")) > 1800 Then
                 .Text = Format(DA.開始西暦, "yyyy/MM/dd")
+            Else
+                .Text = ""
             End If
         End With
         With TEnd
             If Val(Format(DA.終了西暦, "yyyy")) > 1800 Then
                 .Text = Format(DA.終了西暦, "yyyy/MM/dd")
+            Else
+                .Text = ""
             End If
         End With
 
@@ -973,6 +977,7 @@ Public Class Forms01
         '**************************************************
         '
         Call Text_Clear()
+        Act_NO = 0
         Call Button_VB(0)
 
         On Error Resume Next
@@ -1015,7 +1020,7 @@ Public Class Forms01
         LBasClear.和暦_Clear(DA)
 
         '入力チェック
-        Stat = Chk_Read(DA)
+        Stat = Chk_Inp(DA)
         If Stat <> 0 Then Exit Sub
 
         Stat = Data_UPD(DA)
