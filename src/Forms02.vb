@@ -222,7 +222,7 @@ Public Class Forms02
             Else
                 ERR_Sw = LBasUPD.名称_GUPD(DB)
             End If
-        Else
+        ElseIf actno <> 2 Then
             ERR_Sw = LBasIns.名称_GINS(DB)
         End If
 
@@ -379,6 +379,10 @@ Public Class Forms02
         Dim DA As LBasType.名称_F
         Dim ERR_Sw As Integer = 0
         Dim ACT_Name As String = "更新"
+
+        If e.Button <> MouseButtons.Left Then
+            Exit Sub
+        End If
 
         Call LBasClear.名称_Clear(DA)
         If Inp_Chk(DA) <> Nothing Then
