@@ -120,6 +120,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiuBackDAO_OPen = result
 
     End Function
@@ -207,6 +208,9 @@ Module LBASDBDAO00
             Else
                 MessageBox.Show(err_str + Chr(10) + " テーブル '" + tbl_name + " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             End If
+        Finally
+            If Not sql_readrec Is Nothing Then sql_readrec.Close()
+            If Not sql_cnn Is Nothing Then sql_cnn.Close()
         End Try
 
         ' rtn1 drops to 0 only on a match, so an odt1 computed from rows that were not 令和 is
@@ -423,6 +427,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiDAO01_Open = result
 
     End Function
@@ -548,6 +553,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO01_Open = result
 
     End Function
@@ -684,6 +690,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO02_Open = result
 
     End Function
@@ -795,6 +802,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO03_Open = result
 
     End Function
@@ -906,6 +914,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO04_Open = result
 
     End Function
@@ -1013,6 +1022,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO05_Open = result
 
     End Function
@@ -1120,6 +1130,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO06_Open = result
 
     End Function
@@ -1236,6 +1247,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO11_Open = result
 
     End Function
@@ -1351,6 +1363,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO12_Open = result
 
     End Function
@@ -1461,6 +1474,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         和暦DAO_Open = result
 
     End Function
@@ -1569,6 +1583,7 @@ Module LBASDBDAO00
             MsgBox(Str(Err.Number) + ":" + Err.Description + Chr(13) + "テーブル '" + TableName + "' を作成できませんでした。", 64)
         End If
 
+        PMHDB.Close()
         JichiHDAO50_Open = result
 
     End Function
