@@ -134,7 +134,7 @@ Module LBASDBDAOP0
                 DAODB.Close()
                 DAODB = Nothing
             End If
-            ' Only this branch closes DAODB; the create path below returns with it still open.
+            ' This branch and the create path below both close DAODB before returning.
             Return i
         End If
 
@@ -180,6 +180,8 @@ Module LBASDBDAOP0
             MsgBox(strMsg, MsgBoxStyle.Information)
         End If
 
+        DAODB.Close()
+        DAODB = Nothing
         Return i
     End Function
     ''' <summary>
@@ -293,6 +295,8 @@ Module LBASDBDAOP0
             MsgBox(strMsg, MsgBoxStyle.Information)
         End If
 
+        DAODB.Close()
+        DAODB = Nothing
         Return i
     End Function
     ''' <summary>
@@ -421,6 +425,8 @@ Module LBASDBDAOP0
             MsgBox(strMsg, MsgBoxStyle.Information)
         End If
 
+        DAODB.Close()
+        DAODB = Nothing
         Return i
     End Function
     ''' <summary>
@@ -539,6 +545,8 @@ Module LBASDBDAOP0
             MsgBox(strMsg, MsgBoxStyle.Information)
         End If
 
+        DAODB.Close()
+        DAODB = Nothing
         Return i
     End Function
 
