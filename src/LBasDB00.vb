@@ -122,6 +122,8 @@ Module LBasDB00
                 Else
                     Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
+                If oDR IsNot Nothing Then oDR.Close()
+                If oConnection IsNot Nothing Then oConnection.Close()
             End Try
         End If
         JichiD000_Max = Nc
@@ -205,6 +207,8 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
         JichiD001_Max = Nc
     End Function
@@ -241,6 +245,8 @@ Module LBasDB00
             If oDR.Read = True Then
                 If IsDBNull(oDR("最終番号")) = False Then
                     Nc = CLng(oDR("最終番号"))
+                Else
+                    Nc = 0
                 End If
             End If
             oDR.Close()
@@ -258,10 +264,12 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
-        ' With no rows for the year MAX returns NULL and Nc stays at -1, so the result is Para -
-        ' 1. For example, Para = 1 gives 0, while a stored maximum of 15 gives 16. A missing file,
-        ' or any other error after its message box, also leaves -1 and gives Para - 1.
+        ' With no rows for the year MAX returns NULL and Nc is set to 0, so the result is Para.
+        ' For example, Para = 1 gives 1, while a stored maximum of 15 gives 16. A missing file,
+        ' or any other error after its message box, leaves -1 and gives Para - 1.
         JichiD001_MaxNO = Nc + Para
     End Function
     ' *************************************
@@ -314,6 +322,8 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
     End Function
     ' **************************************************************
@@ -440,6 +450,8 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
         JichiH001_Max = Nc
     End Function
@@ -512,6 +524,8 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
         ' DA is passed ByRef, so 款 or 項 is written back only when the aggregate row was read. An
         ' exception sets EFG to -1 and leaves DA untouched, so the -99 put in Nc for a missing
@@ -669,6 +683,8 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
         JichiH002_MaxNo = Nc + Para
     End Function
@@ -723,6 +739,8 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
         JichiH002_Max = Nc
     End Function
@@ -1182,6 +1200,8 @@ Module LBasDB00
             Else
                 Windows.Forms.MessageBox.Show(TYD.ER_String & vbLf & " テーブル '" + TAB & " エラー", "エラー", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If oDR IsNot Nothing Then oDR.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
         和暦_MaxNO = Nc + Para
     End Function
