@@ -58,6 +58,8 @@ Module LBasDBP0
 
                 Access_RS.ER_String = ""
             Catch ex As Exception
+                If dr IsNot Nothing Then dr.Close()
+                If cn IsNot Nothing Then cn.Close()
                 intRET = (-1)
                 Access_RS.ER_String = ex.Message
                 ' "Not found" messages in Japanese or English give a silent 0. Every other error
