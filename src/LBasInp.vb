@@ -102,6 +102,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         年度_Ginput = retry
@@ -167,6 +169,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         年度日付_Ginput = retry
@@ -292,6 +296,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         費目_Ginput = retry
@@ -397,6 +403,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
         ' On success, H_LEVEL is taken back from BaseDA, which was assigned from DA before the
         ' query.
@@ -491,6 +499,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         年度予算額_Ginput = retry
@@ -612,6 +622,8 @@ Module LBasInp
                 Else
                     MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
+                If (Not Myrs Is Nothing) Then Myrs.Close()
+                If (Not Mycn Is Nothing) Then Mycn.Close()
             End Try
 
             ' The first failing pass ends the loop, so later totals are not refreshed.
@@ -723,6 +735,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         款金額_Ginput = retry
@@ -804,6 +818,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         繰越_Ginput = retry
@@ -888,6 +904,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         担当_Ginput = retry
@@ -955,6 +973,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         名称_Ginput = retry
@@ -1025,6 +1045,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         行数_Ginput = retry
@@ -1092,6 +1114,8 @@ Module LBasInp
             Else
                 MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         明細_Ginput = retry
@@ -1151,6 +1175,8 @@ Module LBasInp
             Else
                 MessageBox.Show(BaseDA.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         DBBackUP_Ginput = retry
@@ -1216,7 +1242,7 @@ Module LBasInp
                 ' Setting -1 first makes the following assignment a real change, so
                 ' SelectedIndexChanged handlers run even if index 4 was already selected.
                 WG.SelectedIndex = -1
-                WG.SelectedIndex = 4
+                WG.SelectedIndex = Math.Min(4, WG.Items.Count - 1)
             End If
 
         Catch ex As Exception
@@ -1224,8 +1250,10 @@ Module LBasInp
             MDBCN.ER_String = ex.Message()
             If (InStr(MDBCN.ER_String, "見つかりません") <> False Or InStr(MDBCN.ER_String, "Could not find file") <> False) Then
             Else
-                MessageBox.Show(BaseDA.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         Return i
@@ -1283,8 +1311,10 @@ Module LBasInp
             MDBCN.ER_String = ex.Message()
             If (InStr(MDBCN.ER_String, "見つかりません") <> False Or InStr(MDBCN.ER_String, "Could not find file") <> False) Then
             Else
-                MessageBox.Show(BaseDA.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         ' DA is replaced only when a row was read. On a miss or an error the caller's DA is left
@@ -1389,8 +1419,10 @@ Module LBasInp
             MDBCN.ER_String = ex.Message()
             If (InStr(MDBCN.ER_String, "見つかりません") <> False Or InStr(MDBCN.ER_String, "Could not find file") <> False) Then
             Else
-                MessageBox.Show(BaseDA.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         ' Returns 0 when no era covers the date or when the query failed. Rymd is "" in both
@@ -1445,6 +1477,8 @@ Module LBasInp
             Else
                 MessageBox.Show(和号_Ret & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If (Not Myrs Is Nothing) Then Myrs.Close()
+            If (Not Mycn Is Nothing) Then Mycn.Close()
         End Try
 
         ' Return FNC replaces whatever was assigned to 和号_Ret, so error text is never handed back
@@ -1561,6 +1595,8 @@ Module LBasInp
                     MessageBox.Show(MDBCN.ER_String & vbLf & " テーブル '" & TBLNM & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
                 symd = ""
+                If (Not Myrs Is Nothing) Then Myrs.Close()
+                If (Not Mycn Is Nothing) Then Mycn.Close()
             End Try
         Else
             symd = ""
