@@ -202,6 +202,7 @@ Module LBasIns
 
         Catch ex As Exception
             担当_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             ' The box shows the exception text with the table name in brackets. The function still
             ' returns 1, so callers must check the result.
@@ -304,6 +305,7 @@ Module LBasIns
 
         Catch ex As Exception
             明細_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & WR_In_DB_Name & "]エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
@@ -388,6 +390,7 @@ Module LBasIns
 
         Catch ex As Exception
             費目_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & WR_DB_Name & "]エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
@@ -471,6 +474,7 @@ Module LBasIns
 
         Catch ex As Exception
             予算書_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & WR_DB_Name & "]エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
@@ -553,6 +557,7 @@ Module LBasIns
 
         Catch ex As Exception
             決算書_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & WR_DB_Name & "]エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
@@ -628,6 +633,7 @@ Module LBasIns
 
         Catch ex As Exception
             繰越_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & WR_DB_Name & "]エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
@@ -703,6 +709,7 @@ Module LBasIns
 
         Catch ex As Exception
             年度_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & WR_Year_DB_Name & "]エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
@@ -772,6 +779,7 @@ Module LBasIns
 
         Catch ex As Exception
             年度日付_GINS = 1
+            If WR_OleDbConnection_UPDATE IsNot Nothing Then WR_OleDbConnection_UPDATE.Close()
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & WR_DB_Name & "]エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Function
