@@ -112,6 +112,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         和暦_GUPD = W_ERR
     End Function
@@ -191,6 +193,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         明細_GUPD = W_ERR
     End Function
@@ -259,6 +263,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         費目款_GUPD = W_ERR
     End Function
@@ -455,6 +461,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         費目_GUPD = W_ERR
     End Function
@@ -874,6 +882,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         担当_GUPD = W_ERR
     End Function
@@ -1076,6 +1086,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         年度_GUPD = W_ERR
     End Function
