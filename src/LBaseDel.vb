@@ -46,6 +46,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
@@ -95,6 +97,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
@@ -140,6 +144,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
@@ -184,6 +190,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
@@ -231,6 +239,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
@@ -276,6 +286,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
@@ -327,6 +339,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
@@ -372,6 +386,8 @@ Module LBaseDel
             ' /*** ｴﾗｰ ***/
             DA.ER_String = e.Message
             ret = 1
+        Finally
+            If Connection IsNot Nothing Then Connection.Close()
         End Try
         Return ret
     End Function
