@@ -652,6 +652,9 @@ Public Class Form002
     Private Sub OKButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles OKButton.MouseDown
         Dim FLG As LBasType.費目_F
         Dim DBERR As Integer = 0
+        If e.Button <> MouseButtons.Left Then
+            Exit Sub
+        End If
         LBasClear.費目_Clear(FLG)
         ''---------年度設定
         Cursor = Cursors.WaitCursor '時計アイコン
