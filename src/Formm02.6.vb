@@ -531,6 +531,7 @@ Partial Public Class Formm02
         Dim RetRow As Integer
         Dim Ret As Integer = 0
 
+        If e.RowIndex < 0 Then Exit Sub
 
         LBasClear.明細_Clear(L明細_S)
 

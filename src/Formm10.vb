@@ -87,6 +87,7 @@ Public Class Formm10
         Dim ER As Integer = 0
         Dim EM As String = ""
 
+        If e.RowIndex < 0 Then Exit Sub
         RowsCount = Me.meidat.Rows.GetRowCount(DataGridViewElementStates.Selected)
 
         LBasClear.年度_Clear(DA)
