@@ -129,6 +129,8 @@ Public Class Form001
                 Else
                     MessageBox.Show(DBDB_Inf.ER_String & vbLf & " テーブル '" & TABLE2_Name & " エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
+                If DR IsNot Nothing Then DR.Close()
+                If Connection IsNot Nothing Then Connection.Close()
             End Try
 
             ' If the income pass fails, the spending pass is not run.

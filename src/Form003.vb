@@ -294,6 +294,8 @@ Public Class Form003
                           & " テーブル '" & M_NAME1 & " エラー", "エラー", _
                           MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If MRDR IsNot Nothing Then MRDR.Close()
+            If MCNN IsNot Nothing Then MCNN.Close()
         End Try
         費目_ADD = ITM
     End Function

@@ -303,6 +303,8 @@ Public Class FormP04
             Retcd = 1
             Wrk.ER_String = ex.Message
             MessageBox.Show(Wrk.ER_String, "メッセージ")
+            If retReader04 IsNot Nothing Then retReader04.Close()
+            If dbcms04 IsNot Nothing Then dbcms04.Close()
         End Try
 
         Return Retcd
@@ -432,6 +434,8 @@ Public Class FormP04
             Retcd = 1
             Wrk.ER_String = ex.Message
             MessageBox.Show(Wrk.ER_String, "メッセージ")
+            If retReader04 IsNot Nothing Then retReader04.Close()
+            If dbcms04 IsNot Nothing Then dbcms04.Close()
         End Try
 
         Return Retcd
@@ -577,6 +581,8 @@ Public Class FormP04
             Retcd = 1
             Wrk.ER_String = ex.Message
             MessageBox.Show(Wrk.ER_String, "メッセージ")
+            If retReader04 IsNot Nothing Then retReader04.Close()
+            If dbcms04 IsNot Nothing Then dbcms04.Close()
         End Try
 
         Return Retcd
@@ -963,6 +969,8 @@ Public Class FormP04
             Retcd = 1
             Wrk.ER_String = ex.Message
             MessageBox.Show(Wrk.ER_String, "メッセージ")
+            If retReaderc1 IsNot Nothing Then retReaderc1.Close()
+            If dbcmsc1 IsNot Nothing Then dbcmsc1.Close()
         End Try
         Data_Set = Retcd
     End Function
@@ -1218,6 +1226,8 @@ Public Class FormP04
             Retcd = 1
             Wrk.ER_String = ex.Message
             MessageBox.Show(Wrk.ER_String, "メッセージ")
+            If retReaderc1 IsNot Nothing Then retReaderc1.Close()
+            If dbcmsc1 IsNot Nothing Then dbcmsc1.Close()
         End Try
         Data_PSet = Retcd
 

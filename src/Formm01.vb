@@ -953,6 +953,8 @@ Public Class Formm01
             Kan_Data = 1
             W_DA.ER_String = ex.Message
             MessageBox.Show(W_DA.ER_String, "メッセージ")
+            If OleDbDR IsNot Nothing Then OleDbDR.Close()
+            If OleDbCn IsNot Nothing Then OleDbCn.Close()
         End Try
         Me.Cursor = Cursors.Default  ' カーソルを元に戻す
         Return Kan_Data
@@ -1030,6 +1032,8 @@ Public Class Formm01
             Kan_Data = 1
             W_DA.ER_String = ex.Message
             MessageBox.Show(W_DA.ER_String, "メッセージ")
+            If OleDbDR IsNot Nothing Then OleDbDR.Close()
+            If OleDbCn IsNot Nothing Then OleDbCn.Close()
         End Try
         Me.Cursor = Cursors.Default  ' カーソルを元に戻す
         Return Kan_Data
@@ -1099,6 +1103,8 @@ Public Class Formm01
             Kan_Data = 1
             W_DA.ER_String = ex.Message
             MessageBox.Show(W_DA.ER_String, "メッセージ")
+            If OleDbDR IsNot Nothing Then OleDbDR.Close()
+            If OleDbCn IsNot Nothing Then OleDbCn.Close()
         End Try
         Me.Cursor = Cursors.Default  ' カーソルを元に戻す
         Return Kan_Data

@@ -233,14 +233,16 @@ Public Class Formnen
         SQL = SQL & " FROM " & CO
         SQL = SQL & " ORDER BY 年度 "
 
+        Dim OleDbConnection As System.Data.OleDb.OleDbConnection = Nothing
+        Dim odDataReader As System.Data.OleDb.OleDbDataReader = Nothing
         Try
-            Dim OleDbConnection As New System.Data.OleDb.OleDbConnection(TDBA.MDB_DBConection)
+            OleDbConnection = New System.Data.OleDb.OleDbConnection(TDBA.MDB_DBConection)
             Dim OleDbCommand As New System.Data.OleDb.OleDbCommand(SQL, OleDbConnection)
             ' 0 means no time limit, so the read waits as long as the database takes.
             OleDbCommand.CommandTimeout = 0
             OleDbConnection.Open()
 
-            Dim odDataReader As System.Data.OleDb.OleDbDataReader = OleDbCommand.ExecuteReader()
+            odDataReader = OleDbCommand.ExecuteReader()
             年度_Aditm = 1
             Do While (odDataReader.Read)
                 年度_Aditm = 0
@@ -264,6 +266,8 @@ Public Class Formnen
             DA.ER_String = ex.Message
             MessageBox.Show(DA.ER_String, "メッセージ")
 
+            If odDataReader IsNot Nothing Then odDataReader.Close()
+            If OleDbConnection IsNot Nothing Then OleDbConnection.Close()
         End Try
 
         Me.Cursor = Cursors.Default

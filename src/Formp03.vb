@@ -185,6 +185,8 @@ Public Class Formp03
                 R_Cnt = 1
                 wkAD.ER_String = ex.Message                            'エラ内容
                 MessageBox.Show(wkAD.ER_String, "メッセージ")
+                If wk_rs IsNot Nothing Then wk_rs.Close()
+                If DBcn IsNot Nothing Then DBcn.Close()
             End Try
         End With
         Me.Cursor = Cursors.Default              'カーソルを砂時計からデフォルトに戻す
@@ -384,6 +386,8 @@ Public Class Formp03
             Front_Read = 1
             wkAD.ER_String = ex.Message                            'エラ内容
             MessageBox.Show(wkAD.ER_String, "メッセージ")
+            If wk_rs IsNot Nothing Then wk_rs.Close()
+            If DBcn IsNot Nothing Then DBcn.Close()
         End Try
         Return Front_Read
     End Function
@@ -660,6 +664,8 @@ Public Class Formp03
             LSWa = 1
             wkAD.ER_String = ex.Message                            'エラ内容
             MessageBox.Show(wkAD.ER_String, "メッセージ")
+            If wk_rs IsNot Nothing Then wk_rs.Close()
+            If DBcn IsNot Nothing Then DBcn.Close()
         End Try
         ' The last page is padded only after a full run, so a stopped or failed run leaves it
         ' short.

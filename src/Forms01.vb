@@ -609,6 +609,8 @@ Public Class Forms01
             Else
                 MessageBox.Show(DA.ER_String, "メッセージ")
             End If
+            If md01_reader IsNot Nothing Then md01_reader.Close()
+            If MC IsNot Nothing Then MC.Close()
         End Try
 
         ' Returns 1 when the query yields no rows and 0 when at least one row was read. Returns -1

@@ -121,6 +121,8 @@ Public Class Forms02
                 " テーブル '" & WHERE_W & " エラー", "エラー" _
                 , MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            If dbREC IsNot Nothing Then dbREC.Close()
+            If CONN IsNot Nothing Then CONN.Close()
         End Try
         名称_Input = ERR_Sw
     End Function

@@ -382,6 +382,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         費目_CLSGUPD = W_ERR
     End Function
@@ -531,6 +533,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         費目決算_GUPD = W_ERR
     End Function
@@ -606,6 +610,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         予算_GUPD = W_ERR
     End Function
@@ -681,6 +687,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         決算_GUPD = W_ERR
     End Function
@@ -744,6 +752,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         費目繰越CLEAR_GUPD = W_ERR
     End Function
@@ -811,6 +821,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         繰越_GUPD = W_ERR
     End Function
@@ -943,6 +955,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         行数_GUPD = W_ERR
     End Function
@@ -1002,6 +1016,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         名称_GUPD = W_ERR
     End Function
@@ -1152,6 +1168,8 @@ Module LBasUPD
             W_ERR = 1
             DA.ER_String = myException.Message
             MessageBox.Show(DA.ER_String & vbLf & "[" & wkTBLName & "]更新エラー", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        Finally
+            If OraDB_Connection IsNot Nothing Then OraDB_Connection.Close()
         End Try
         年度日付_GUPD = W_ERR
     End Function
