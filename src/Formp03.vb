@@ -429,6 +429,10 @@ Public Class Formp03
         PrintNo = 1
 
         LSWa = ExCel_Aloc(Lpname)
+        If FA.Exc_FLG <> 0 And LSWa <> 0 Then
+            MsgBox("EXCELファイルを開けません。", MsgBoxStyle.Exclamation, "メッセージ")
+            Return LSWa
+        End If
 
         FA.頁NO = 1
         Call LBasClear.明細_Clear(LMeiB)
