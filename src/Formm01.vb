@@ -1232,6 +1232,7 @@ Public Class Formm01
         Pra = ""
         Err_State = ""
 
+        If e.RowIndex < 0 Then Exit Sub
         cnt = meidat.Rows.GetRowCount(DataGridViewElementStates.Selected)
         Call LBasClear.費目_Clear(Wk_Data)
         Wk_Data.入出 = OGATA_INOUT
@@ -1325,6 +1326,9 @@ Public Class Formm01
         Dim Wk_Data As LBasType.費目_F
         Dim Err_number As Integer = 0
 
+        If e.Button <> MouseButtons.Left Then
+            Exit Sub
+        End If
         Call LBasClear.費目_Clear(Wk_Data)
         ' A validation failure exits before the buttons are disabled, so nothing needs restoring.
         If Inp_Chk(Wk_Data, 4) <> 0 Then
