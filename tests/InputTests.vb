@@ -86,6 +86,15 @@ Public Class InputTests
         S = Slips()
         Assert.Equal(1, S.Count)
         Assert.Equal({1, "切手代", 5500}, {S(0)("登録番号"), Trim(S(0)("摘要")), S(0)("差引残額")})
+        ' a gap in the stored numbers stays when the year is saved again
+        Assert.Equal(0, 明細_GINS(New 明細_F With {.年度 = 2024, .入出 = 1, .登録番号 = 3, .起票日 = #5/1/2024#, .款 = 1, .項 = 1, .摘要 = "文具", .支出金額 = 500}))
+        Using F As New Formm02
+            F.Show()
+            Assert.Equal("3", Trim(F.meidat(0, 1).Value))
+            Ui.Handle(F, "OKButton_Click")
+        End Using
+        S = Slips()
+        Assert.Equal({1, 3}, S.Select(Function(R) CInt(R("登録番号"))))
     End Sub
 
     <Fact>

@@ -73,6 +73,16 @@ Public Class OutputTests
         Assert.Equal("会費 年額", Col(Print & " LIMIT 1", "説明"))
         Assert.Equal("113,000円(収入総額)-48,000円(支出総額)=65,000円(残額は令和07年度会計へ繰越)", Col(Print & " LIMIT 1", "繰越文字列A"))
         Assert.Equal("令和06年度  桜町自治会  決算書", Col(Print & " LIMIT 1", "自治会名"))
+        ' with one income 款, the expense side's first 款 has the same number and keeps its amounts
+        Assert.Equal(0, OLEexSQL("DELETE FROM 費目マスタ WHERE 入出 = 0 AND 款 = 2", ""))
+        Assert.Equal(0, OLEexSQL("DELETE FROM 出納明細 WHERE 入出 = 0 AND 款 = 2", ""))
+        Using F As New FormP04
+            F.Show()
+            Answer = Function(m) DialogResult.Yes
+            Ui.Handle(F, "OKButton_Click")
+        End Using
+        Assert.Equal("1,1,99,1,1,2,2,99", Col(Main, "款", False))
+        Assert.Equal("100000,0,100000,30000,0,50000,0,80000", Col(Main, "予算額", False))
     End Sub
 
     <Fact>
