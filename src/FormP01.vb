@@ -212,7 +212,7 @@ Public Class FormP01
         Dim oleDbDr As OleDb.OleDbDataReader
         Dim wtable As String
 
-        Dim I586 As LBasType.費目_F
+        Dim w_rec As LBasType.費目_F
         Dim r, p As Integer
         Dim w9 As Long
         Dim w_title As String
@@ -254,9 +254,9 @@ Public Class FormP01
 
                 'DB情報取得
                 r = 0
-                Call 予算_Copy(I586, oleDbDr)
+                Call 予算_Copy(w_rec, oleDbDr)
 
-                Call Grid_ADD(I586)
+                Call Grid_ADD(w_rec)
 
             Loop
             ' 後処理()
@@ -269,14 +269,14 @@ Public Class FormP01
                 .Transaction = Nothing
             End With
 
-            I586.ER_String = ""
+            w_rec.ER_String = ""
 
         Catch ex As Exception
             ' SQL実行に失敗
             r = 1
-            I586.ER_String = ex.Message
+            w_rec.ER_String = ex.Message
             '実行時メッセージ
-            MessageBox.Show(I586.ER_String, "メッセージ")
+            MessageBox.Show(w_rec.ER_String, "メッセージ")
 
 
             If oleDbDr IsNot Nothing Then oleDbDr.Close()
@@ -301,8 +301,8 @@ Public Class FormP01
         Dim oleDbDr As OleDb.OleDbDataReader
         Dim wtable As String
 
-        Dim I586 As LBasType.費目_F
-        Dim wm_zen, w_zen, w_kon, w_896 As LBasType.費目_F
+        Dim w_rec As LBasType.費目_F
+        Dim wm_zen, w_zen, w_kon, w_row As LBasType.費目_F
         Dim w_kuri As LBasType.繰越_F
         Dim r, p As Integer
         Dim w9 As Long
@@ -351,86 +351,86 @@ Public Class FormP01
             Do While oleDbDr.Read()
                 'DB情報取得
                 r = 0
-                Call 費目_Copy(I586, oleDbDr)
+                Call 費目_Copy(w_rec, oleDbDr)
                 ' 款 totals are fetched only when 款 differs from the previous row. So within one 款
                 ' only its first 項 row carries 款予算額, 款前年予算額 and 増減. Later rows get zeros and an
                 ' empty 款費目名.
-                If wm_zen.款 <> I586.款 Then
-                    wm_zen.款 = I586.款
+                If wm_zen.款 <> w_rec.款 Then
+                    wm_zen.款 = w_rec.款
                     Call 費目_Clear(w_kon)
-                    w_kon.年度 = I586.年度
-                    w_kon.入出 = I586.入出
-                    w_kon.款 = I586.款
+                    w_kon.年度 = w_rec.年度
+                    w_kon.入出 = w_rec.入出
+                    w_kon.款 = w_rec.款
                     wA = 款金額_Ginput(w_kon)
                     Call 費目_Clear(w_zen)
                     ' The same 入出 and 款 one year earlier gives the previous-year amount.
-                    w_zen.年度 = I586.年度 - 1
-                    w_zen.入出 = I586.入出
-                    w_zen.款 = I586.款
+                    w_zen.年度 = w_rec.年度 - 1
+                    w_zen.入出 = w_rec.入出
+                    w_zen.款 = w_rec.款
                     wA = 款金額_Ginput(w_zen)
-                    I586.款予算額 = w_kon.款予算額
-                    I586.款前年予算額 = w_zen.款予算額
+                    w_rec.款予算額 = w_kon.款予算額
+                    w_rec.款前年予算額 = w_zen.款予算額
                     ' The difference is this year minus last year, e.g. 150000 - 120000 = 30000. A
                     ' cut gives a negative value.
-                    I586.款予算増減 = I586.款予算額 - I586.款前年予算額
+                    w_rec.款予算増減 = w_rec.款予算額 - w_rec.款前年予算額
 
                     '1.472 2023/03/18 前年繰越項目を取り込む ---------------------
-                    If I586.前年繰越費目 = 1 Then
-                        w_kuri.年度 = I586.年度
+                    If w_rec.前年繰越費目 = 1 Then
+                        w_kuri.年度 = w_rec.年度
                         If 繰越_Ginput(w_kuri) = 0 Then
-                            I586.予算額 = w_kuri.前年繰越額
-                            I586.決算額 = w_kuri.前年繰越額
+                            w_rec.予算額 = w_kuri.前年繰越額
+                            w_rec.決算額 = w_kuri.前年繰越額
                         End If
                     End If
                     '1.472 2023/03/18 前年繰越項目を取り込む ---------------------
 
                 Else
-                    I586.款予算額 = 0
-                    I586.款前年予算額 = 0
-                    I586.款予算増減 = 0
-                    I586.款費目名 = ""
-                    w_896 = I586
+                    w_rec.款予算額 = 0
+                    w_rec.款前年予算額 = 0
+                    w_rec.款予算増減 = 0
+                    w_rec.款費目名 = ""
+                    w_row = w_rec
                 End If
                 ' When 出力 = 0, 項費目名 is blanked and 説明 stays as read. Otherwise 説明 is rebuilt from
                 ' 項費目名 through Moji_Wari with 50. Spending rows with a nonzero 予算額 also get the
                 ' amount after one space.
-                If I586.出力 = 0 Then
-                    I586.項費目名 = ""
+                If w_rec.出力 = 0 Then
+                    w_rec.項費目名 = ""
                 Else
-                    wB = Moji_Len(Trim(I586.項費目名))
-                    If I586.入出 = 0 Or I586.予算額 = 0 Then
-                        I586.説明 = Moji_Wari(Trim(I586.項費目名), 1, 50, p)
+                    wB = Moji_Len(Trim(w_rec.項費目名))
+                    If w_rec.入出 = 0 Or w_rec.予算額 = 0 Then
+                        w_rec.説明 = Moji_Wari(Trim(w_rec.項費目名), 1, 50, p)
                     Else
                         p = 0
-                        I586.説明 = Moji_Wari(Trim(I586.項費目名), 1, 50, p) + Space(1) + Trim(kanma(I586.予算額, 10, 0))
+                        w_rec.説明 = Moji_Wari(Trim(w_rec.項費目名), 1, 50, p) + Space(1) + Trim(kanma(w_rec.予算額, 10, 0))
                     End If
                 End If
                 ' Each master row produces two 予算書 rows: the row itself and a spacer copy with 款
                 ' amounts, 款費目名 and 説明 cleared. 行番号 runs 1,2 for the first master row and 3,4 for
                 ' the second, so three master rows give 1 to 6.
-                w_896 = I586
-                w_896.行番号 = w9
+                w_row = w_rec
+                w_row.行番号 = w9
                 '新規
-                r = 予算書_GINS(w_896)
+                r = 予算書_GINS(w_row)
                 ' The loop stops at the first failed insert. Rows inserted before it stay in the
                 ' grid.
                 If r <> 0 Then
                     Exit Do
                 End If
-                Call Grid_ADD(w_896)
+                Call Grid_ADD(w_row)
                 w9 = w9 + 1
-                w_896.款予算額 = 0
-                w_896.款前年予算額 = 0
-                w_896.款予算増減 = 0
-                w_896.款費目名 = ""
-                w_896.説明 = ""
-                w_896.行番号 = w9
+                w_row.款予算額 = 0
+                w_row.款前年予算額 = 0
+                w_row.款予算増減 = 0
+                w_row.款費目名 = ""
+                w_row.説明 = ""
+                w_row.行番号 = w9
                 '新規
-                r = 予算書_GINS(w_896)
+                r = 予算書_GINS(w_row)
                 If r <> 0 Then
                     Exit Do
                 End If
-                Call Grid_ADD(w_896)
+                Call Grid_ADD(w_row)
                 w9 = w9 + 1
             Loop
             ' 後処理()
@@ -441,13 +441,13 @@ Public Class FormP01
                 .Connection = Nothing
                 .Transaction = Nothing
             End With
-            I586.ER_String = ""
+            w_rec.ER_String = ""
         Catch ex As Exception
             ' SQL実行に失敗
             r = 1
-            I586.ER_String = ex.Message
+            w_rec.ER_String = ex.Message
             '実行時メッセージ
-            MessageBox.Show(I586.ER_String, "メッセージ")
+            MessageBox.Show(w_rec.ER_String, "メッセージ")
             If oleDbDr IsNot Nothing Then oleDbDr.Close()
             If oleDbConn IsNot Nothing Then oleDbConn.Close()
         End Try
@@ -462,7 +462,7 @@ Public Class FormP01
     Private Function Data_UPD(ByVal DA As LBasType.費目_F) As Integer
 
         Dim W_DB As FormSrv.MDBDB_F
-        Dim w2586 As LBasType.費目_F
+        Dim w_row As LBasType.費目_F
         Dim w As String
         Dim i, j, p As Integer
 
@@ -488,56 +488,56 @@ Public Class FormP01
 
             For i = 0 To .RowCount - 1
 
-                Call 費目_Clear(w2586)
+                Call 費目_Clear(w_row)
 
-                w2586.年度 = DA.年度
+                w_row.年度 = DA.年度
 
                 j = i : p = 0
                 If IsNumeric(.Item(p, j).Value) Then
-                    w2586.行番号 = kanmanukiL(.Item(p, j).Value)
+                    w_row.行番号 = kanmanukiL(.Item(p, j).Value)
                 End If
 
                 p = 1   '入出
-                w2586.入出 = 0
+                w_row.入出 = 0
                 ' Only the exact text 支出 becomes 1. Any other text, including a blank cell, is
                 ' saved as income (0), mirroring Grid_ADD.
                 If Len(Trim(.Item(p, j).Value)) > 0 Then
                     w = Trim(.Item(p, j).Value)
                     If Trim(w) = ("支出") Then
                         '支出
-                        w2586.入出 = 1
+                        w_row.入出 = 1
                     End If
                 End If
 
                 p = 2   '款
                 If IsNumeric(.Item(p, j).Value) Then
-                    w2586.款 = kanmanukiL(.Item(p, j).Value)
+                    w_row.款 = kanmanukiL(.Item(p, j).Value)
                 End If
                 p = 3   '款費目名
-                w2586.款費目名 = Trim(.Item(p, j).Value)
+                w_row.款費目名 = Trim(.Item(p, j).Value)
                 p = 4   '款予算額
                 If IsNumeric(.Item(p, j).Value) Then
-                    w2586.款予算額 = kanmanukiL(.Item(p, j).Value)
+                    w_row.款予算額 = kanmanukiL(.Item(p, j).Value)
                 End If
                 p = 5  '款前年予算額
                 If IsNumeric(.Item(p, j).Value) Then
-                    w2586.款前年予算額 = kanmanukiL(.Item(p, j).Value)
+                    w_row.款前年予算額 = kanmanukiL(.Item(p, j).Value)
                 End If
                 p = 6  '款予算増減
                 If IsNumeric(.Item(p, j).Value) Then
-                    w2586.款予算増減 = kanmanukiL(.Item(p, j).Value)
+                    w_row.款予算増減 = kanmanukiL(.Item(p, j).Value)
                 End If
                 p = 7  '説明
-                w2586.説明 = Trim(.Item(p, j).Value)
+                w_row.説明 = Trim(.Item(p, j).Value)
 
                 ' Only rows with a nonzero 款 are written. 行番号 is renumbered from 1 in grid order,
                 ' so rows deleted in the grid leave no gaps. The empty new-row line at the bottom
                 ' of the grid has no 款 and is skipped. Spacer rows keep their 款, so they are
                 ' written too.
-                If w2586.款 <> 0 Then
-                    w2586.行番号 = w9
+                If w_row.款 <> 0 Then
+                    w_row.行番号 = w9
                     '新規
-                    data_UPD = 予算書_GINS(w2586)
+                    data_UPD = 予算書_GINS(w_row)
                     If data_UPD <> 0 Then
                         Exit For
                     End If
@@ -561,8 +561,8 @@ Public Class FormP01
         Dim oleDbCmd As OleDb.OleDbCommand
         Dim oleDbDr As OleDb.OleDbDataReader
         Dim wtable As String
-        Dim I586 As LBasType.費目_F
-        Dim w2586 As LBasType.費目_F
+        Dim w_rec As LBasType.費目_F
+        Dim w_row As LBasType.費目_F
         Dim p, i As Integer
         Dim w9 As Long
         Dim w_title As String
@@ -604,17 +604,17 @@ Public Class FormP01
             Do While oleDbDr.Read()
                 'DB情報取得
                 r = 0
-                Call 予算_Copy(I586, oleDbDr)
+                Call 予算_Copy(w_rec, oleDbDr)
                 '追加設定
-                w2586 = I586
-                With w2586
+                w_row = w_rec
+                With w_row
                     .自治会名 = Trim(DA.自治会名)
                     ' 印刷登録番号 runs from 1 in read order. 自治会名 here is the full title text taken
                     ' from TName, not the bare association name.
                     .印刷登録番号 = w9
                 End With
                 '新規
-                r = 予算_GPINS(w_title, w2586)
+                r = 予算_GPINS(w_title, w_row)
                 If r <> 0 Then
                     Exit Do
                 End If
@@ -636,14 +636,14 @@ Public Class FormP01
                 .Connection = Nothing
                 .Transaction = Nothing
             End With
-            I586.ER_String = ""
+            w_rec.ER_String = ""
 
         Catch ex As Exception
             ' SQL実行に失敗
             r = 1
-            I586.ER_String = ex.Message
+            w_rec.ER_String = ex.Message
             '実行時メッセージ
-            MessageBox.Show(I586.ER_String, "メッセージ")
+            MessageBox.Show(w_rec.ER_String, "メッセージ")
 
             If oleDbDr IsNot Nothing Then oleDbDr.Close()
             If oleDbConn IsNot Nothing Then oleDbConn.Close()
@@ -996,7 +996,7 @@ Public Class FormP01
     '-----------------------------------------------------------------------
     Private Sub PriButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PriButton.Click
 
-        Dim I586 As LBasType.費目_F
+        Dim w_rec As LBasType.費目_F
         Dim PtblName As String = ""
         Dim Rptname As String = ""
         Dim r As Integer = 0
@@ -1012,11 +1012,11 @@ Public Class FormP01
         Event_chk = 0
         ' Validation runs before the buttons are disabled, so a failure leaves the screen
         ' unchanged.
-        If Inp_Chk(I586) <> 0 Then Exit Sub
+        If Inp_Chk(w_rec) <> 0 Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         Me.StopButton.Enabled = True
         Call Button_VB(False)
-        r = Data_PSet(I586)
+        r = Data_PSet(w_rec)
         If r = -9999 Then
             MsgBox("ユーザーにより中止されました。", MsgBoxStyle.Exclamation, "メッセージ")
         End If
@@ -1031,16 +1031,16 @@ Public Class FormP01
     '   sub   [予算書新規作成]
     '--------------------------------------------------------------------------------
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
-        Dim I586 As LBasType.費目_F
+        Dim w_rec As LBasType.費目_F
         Dim r As Integer = 0
         Dim mjimoku_ok As Integer
         Dim wtitle As String = ""
 
         wtitle = "予算書" : Event_chk = 0
 
-        If Inp_Chk(I586) <> 0 Then Exit Sub
+        If Inp_Chk(w_rec) <> 0 Then Exit Sub
 
-        If JichiH001_Max(wtitle, I586) > 0 Then
+        If JichiH001_Max(wtitle, w_rec) > 0 Then
             mjimoku_ok = MsgBox("現在の情報をクリアし、新規情報として取り込みますか？。", _
                     MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "確認")
         Else
@@ -1052,7 +1052,7 @@ Public Class FormP01
 
             Me.Cursor = Cursors.WaitCursor
             Call Button_VB(False)
-            r = Data_Set(I586)
+            r = Data_Set(w_rec)
 
             Me.Cursor = Cursors.Default
             Call Button_VB(True)
@@ -1063,16 +1063,16 @@ Public Class FormP01
     '   sub   [予算書編集更新]
     '--------------------------------------------------------------------------------
     Private Sub UPDButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UPDButton.Click
-        Dim I586 As LBasType.費目_F
+        Dim w_rec As LBasType.費目_F
 
         Dim r As Integer = 0
         Event_chk = 0
 
-        If Inp_Chk(I586) <> 0 Then Exit Sub
+        If Inp_Chk(w_rec) <> 0 Then Exit Sub
 
         Me.Cursor = Cursors.WaitCursor
         Call Button_VB(False)
-        r = Data_UPD(I586)
+        r = Data_UPD(w_rec)
 
         Me.Cursor = Cursors.Default
         Call Button_VB(True)
