@@ -32,7 +32,7 @@ Partial Public Class Formm02
         Dim worT As Long
         Dim S_ADDT As Long
         Dim SM_FILE As String
-        Dim timestamp As String
+        Dim SQLSTR As String
         Dim SW0 As Integer = 0
         Dim Err_pos As Integer
         Dim Err_name As String
@@ -67,35 +67,35 @@ Partial Public Class Formm02
 
         dst = SM_FILE
 
-        timestamp = " SELECT "
-        timestamp = timestamp & " MEI.* "
+        SQLSTR = " SELECT "
+        SQLSTR = SQLSTR & " MEI.* "
 
-        timestamp = timestamp & ",HIM.款費目名"
-        timestamp = timestamp & ",HIM.項費目名"
+        SQLSTR = SQLSTR & ",HIM.款費目名"
+        SQLSTR = SQLSTR & ",HIM.項費目名"
 
-        timestamp = timestamp & " FROM " & dst & " AS MEI"
+        SQLSTR = SQLSTR & " FROM " & dst & " AS MEI"
         ' LEFT JOIN keeps entries that have no matching 費目マスタ row. Their name columns are then
         ' DBNull, which is checked below.
-        timestamp = timestamp & " LEFT JOIN 費目マスタ AS HIM"
-        timestamp = timestamp & " ON MEI.入出 = HIM.入出"
-        timestamp = timestamp & " AND MEI.年度 = HIM.年度"
-        timestamp = timestamp & " AND MEI.款 = HIM.款"
-        timestamp = timestamp & " AND MEI.項 = HIM.項"
+        SQLSTR = SQLSTR & " LEFT JOIN 費目マスタ AS HIM"
+        SQLSTR = SQLSTR & " ON MEI.入出 = HIM.入出"
+        SQLSTR = SQLSTR & " AND MEI.年度 = HIM.年度"
+        SQLSTR = SQLSTR & " AND MEI.款 = HIM.款"
+        SQLSTR = SQLSTR & " AND MEI.項 = HIM.項"
 
 
         ' OleDb binds "?" by position, so the parameter added below fills this placeholder
         ' whatever its name.
-        timestamp = timestamp & " WHERE MEI.年度 = ?"
+        SQLSTR = SQLSTR & " WHERE MEI.年度 = ?"
 
         'ソート
-        timestamp = timestamp & " ORDER BY MEI.登録番号"
+        SQLSTR = SQLSTR & " ORDER BY MEI.登録番号"
 
         Try
             'データベースへの接続
             MyConnection = New OleDbConnection(SEG_M1.MDB_DBConection)
 
             'データの取り出しコマンド
-            WCOM = New OleDbCommand(timestamp, MyConnection)
+            WCOM = New OleDbCommand(SQLSTR, MyConnection)
             WCOM.Parameters.AddWithValue("@年度", DA.年度)
             ' A timeout of 0 makes the command wait without limit.
             WCOM.CommandTimeout = 0
@@ -199,7 +199,7 @@ Partial Public Class Formm02
         Dim worT As Long
         Dim S_ADDT As Long
         Dim SM_FILE As String
-        Dim timestamp As String
+        Dim SQLSTR As String
         Dim SW0 As Integer = 0
         Dim Err_pos As Integer
         Dim Err_name As String
@@ -228,23 +228,23 @@ Partial Public Class Formm02
 
         dst = SM_FILE
 
-        timestamp = " SELECT "
-        timestamp = timestamp & " MEI.* "
+        SQLSTR = " SELECT "
+        SQLSTR = SQLSTR & " MEI.* "
 
-        timestamp = timestamp & ",HIM.款費目名"
-        timestamp = timestamp & ",HIM.項費目名"
+        SQLSTR = SQLSTR & ",HIM.款費目名"
+        SQLSTR = SQLSTR & ",HIM.項費目名"
 
-        timestamp = timestamp & " FROM " & dst & " AS MEI"
-        timestamp = timestamp & " LEFT JOIN 費目マスタ AS HIM"
-        timestamp = timestamp & " ON MEI.入出 = HIM.入出"
-        timestamp = timestamp & " AND MEI.年度 = HIM.年度"
-        timestamp = timestamp & " AND MEI.款 = HIM.款"
-        timestamp = timestamp & " AND MEI.項 = HIM.項"
+        SQLSTR = SQLSTR & " FROM " & dst & " AS MEI"
+        SQLSTR = SQLSTR & " LEFT JOIN 費目マスタ AS HIM"
+        SQLSTR = SQLSTR & " ON MEI.入出 = HIM.入出"
+        SQLSTR = SQLSTR & " AND MEI.年度 = HIM.年度"
+        SQLSTR = SQLSTR & " AND MEI.款 = HIM.款"
+        SQLSTR = SQLSTR & " AND MEI.項 = HIM.項"
 
-        timestamp = timestamp & " WHERE MEI.年度 = ?"
+        SQLSTR = SQLSTR & " WHERE MEI.年度 = ?"
 
         'ソート
-        timestamp = timestamp & " ORDER BY MEI.登録番号"
+        SQLSTR = SQLSTR & " ORDER BY MEI.登録番号"
 
 
         Try
@@ -252,7 +252,7 @@ Partial Public Class Formm02
             MyConnection = New OleDbConnection(SEG_M1.MDB_DBConection)
 
             'データの取り出しコマンド
-            WCOM = New OleDbCommand(timestamp, MyConnection)
+            WCOM = New OleDbCommand(SQLSTR, MyConnection)
             WCOM.Parameters.AddWithValue("@年度", DA.年度)
             WCOM.CommandTimeout = 0
 
