@@ -1,4 +1,4 @@
-''' <summary>The database stand-in through the program's own functions (issue 4).</summary>
+''' <summary>The database stand-in through the program's own functions.</summary>
 Public Class DbTests
     <Fact>
     Public Sub TheEraTableIsFilledOnceAndKeptAtTheNextStart()

@@ -1,4 +1,4 @@
-''' <summary>HELP and the report runtime tool, which start outside programs, and the date helpers behind a date box (issue 3).</summary>
+''' <summary>HELP and the report runtime tool, which start outside programs, and the date helpers behind a date box.</summary>
 Public Class HelperTests
     Private Shared Function Logged(Target As String, Act As Action) As String
         Dim Log As String = IO.Path.Combine(G_PATH, "called.log")

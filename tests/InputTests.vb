@@ -1,4 +1,4 @@
-''' <summary>The input jobs: cash book, budgets, carry-over and next year (issue 7).</summary>
+''' <summary>The input jobs: cash book, budgets, carry-over and next year.</summary>
 Public Class InputTests
     ''' <summary>Name, current year 2024, 2 income and 2 expense items, 繰越情報 (前年繰越額 10,000).</summary>
     Private Shared Sub Master(Optional Kuri As Boolean = True, Optional Kessan As Boolean = False)

@@ -1,4 +1,4 @@
-''' <summary>The master jobs: association name, fiscal years, current year, items and eras (issue 6).</summary>
+''' <summary>The master jobs: association name, fiscal years, current year, items and eras.</summary>
 Public Class MasterTests
     ''' <summary>Clicks grid row I as a user would: selects it, then runs the form's click handler.</summary>
     Private Shared Sub ClickRow(F As Form, Grid As DataGridView, I As Integer, Handler As String)

@@ -1,5 +1,5 @@
 Imports NPOI.HSSF.UserModel
-''' <summary>The output jobs: 決算書, 予算書, 出納簿 and 費目別 reports and their Excel books (issue 8).</summary>
+''' <summary>The output jobs: 決算書, 予算書, 出納簿 and 費目別 reports and their Excel books.</summary>
 Public Class OutputTests
     ''' <summary>The lines of the last report preview (its .rpt name, a header, a line a row).</summary>
     Private Preview As String()

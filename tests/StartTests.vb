@@ -1,5 +1,5 @@
 Imports Microsoft.Win32
-''' <summary>The first start, the licence dialog and the backup (issue 5).</summary>
+''' <summary>The first start, the licence dialog and the backup.</summary>
 Public Class StartTests
     Private Shared Sub ForgetLicence()
         Registry.CurrentUser.DeleteSubKeyTree("Software\WinJichi", False)
