@@ -8,7 +8,8 @@ Public Class Form003
 
     ''' <summary>
     ''' 年度_GUPD runs twice on fresh copies of DA, first with SELECT_NO 2 and then with 1. Because DX
-    ''' is re-copied each pass, the first setting does not carry into the second call.
+    ''' is re-copied each pass, the first setting does not carry into the second call. A failed first
+    ''' call stops the second.
     ''' </summary>
     Private Function 年度_MOV(ByRef DA As 年度_F) As Integer
         Dim DX As 年度_F
@@ -33,7 +34,9 @@ Public Class Form003
                     年度_MOV = 年度_GUPD(DX)
 
             End Select
-
+            If 年度_MOV <> 0 Then
+                Exit For
+            End If
         Next
 
     End Function

@@ -303,6 +303,15 @@ Public Class InputTests
             Assert.Equal({"開始年月日より終了年月日が同じか小さいです。" & vbLf & "確認して下さい。", "対象年度と開始年に相違。" & vbLf & "確認して下さい。"}, Messages)
         End Using
         Assert.Single(Rows("SELECT * FROM 対象年度"))
+        ' The step that clears the current year fails: 更新 reports the error, and the new year does not become current
+        Rows("CREATE TRIGGER Locked BEFORE UPDATE ON 対象年度 WHEN NEW.NOW_FLG = 0 BEGIN SELECT RAISE(ABORT, 'locked'); END")
+        Using F As New Form003
+            F.Show()
+            Messages.Clear()
+            Ui.Handle(F, "OKButton_Click")
+            Assert.EndsWith("[対象年度]更新エラー", Messages.Last)
+        End Using
+        Assert.Equal({1, 0}, Rows("SELECT NOW_FLG FROM 対象年度 ORDER BY 年度").Select(Function(r) r("NOW_FLG")).ToArray())
     End Sub
     <Fact>
     Public Sub EachInputScreenReturnsToTheMenu()
